@@ -260,6 +260,31 @@ Partial Public Class Class_eRechnung
         End Try
     End Function
 
+    ''' <summary>
+    ''' The VAT rate shared by all line items of the invoice; -1 when they have different rates,
+    ''' 0 when there are none.
+    ''' </summary>
+    Function ust_prozentsatz(ByVal xid_eRechnung As Long) As Double
+        ust_prozentsatz = 0
+        Try
+            Dim cmd As New OleDb.OleDbCommand
+            cmd.Connection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & v_db_name)
+            cmd.CommandText = "select distinct VATRate from eRechnung_detail where ID_eRechnung = ?"
+            cmd.Parameters.AddWithValue("ID_eRechnung", xid_eRechnung)
+            Dim adp As New OleDb.OleDbDataAdapter
+            adp.SelectCommand = cmd
+            Dim xdt As New DataTable
+            adp.Fill(xdt)
+            If xdt.Rows.Count > 1 Then
+                ust_prozentsatz = -1
+            ElseIf xdt.Rows.Count = 1 Then
+                ust_prozentsatz = class_h_db.nz(xdt, 0, "VATRate", 0)
+            End If
+        Catch ex As Exception
+            error_description = Err.Description
+        End Try
+    End Function
+
     Function eRechnung_show(xid As Long) As Boolean
         eRechnung_show = False
         status_show("", False)

@@ -456,4 +456,39 @@ Namespace at.gv.erb.test
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.3752.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://erb.eproc.brz.gv.at/ws/invoicedelivery/201306/")>  _
+    Public Class DeliveryEmbeddedAttachmentType
+        
+        Private nameField As String
+        
+        Private valueField() As Byte
+        
+        '''<remarks/>
+        <System.Xml.Serialization.XmlAttributeAttribute()>  _
+        Public Property name() As String
+            Get
+                Return Me.nameField
+            End Get
+            Set
+                Me.nameField = value
+            End Set
+        End Property
+        
+        '''<remarks/>
+        <System.Xml.Serialization.XmlTextAttribute(DataType:="base64Binary")>  _
+        Public Property Value() As Byte()
+            Get
+                Return Me.valueField
+            End Get
+            Set
+                Me.valueField = value
+            End Set
+        End Property
+    End Class
 End Namespace
