@@ -487,6 +487,7 @@ Module Allgemein
                             End If
                         ElseIf Trim(My.Application.CommandLineArgs(x)) = "-s" Then
                             write_log(True, vlog_file, vlog_table, False, "start_10()", "Commandline-Argument -s", "Silent")
+                            vsilent = True
                         End If
                 End Select
             Next

@@ -251,9 +251,9 @@ Partial Public Class Class_eRechnung
          ' The test site checkbox alone decides the endpoint. The test flag in the envelope is
          ' independent of it.
          If (f.xml_send_test_site_chb.Checked) Then
-            xhttp_url = "https://txm.portal.at/at.gv.bmf.erb.test/V2"
+            xhttp_url = My.Settings.eRechnung_at_gv_erb_test_WSInvoiceDeliveryService
          Else
-            xhttp_url = "https://txm.portal.at/at.gv.bmf.erb/V2"
+            xhttp_url = My.Settings.eRechnung_at_gv_erb_WSInvoiceDeliveryService
          End If
 
          status_fehler_show("Verbinden zu " & xhttp_url, False)

@@ -644,8 +644,8 @@ Partial Public Class Class_eRechnung
                     If vz <> "" Then
                         vline = "<" & segText & "Weight"
                         ' Weight_Unit adds a Unit attribute when it is not null.
-                        If Not IsDBNull(dt_eRechnung_detail.Rows(vi).Item("Weight_Unit")) Then
-                            vline = vline & " " & segText & "Unit=""" & dt_eRechnung_detail.Rows(vi).Item("Weight_Unit") & """" & " "
+                        If Not IsDBNull(dt_eRechnung_detail.Rows(vi).Item("AdditionalInformation_Weight_Unit")) Then
+                            vline = vline & " " & segText & "Unit=""" & dt_eRechnung_detail.Rows(vi).Item("AdditionalInformation_Weight_Unit") & """" & " "
                         End If
                         vline = vline & ">" & vz & "</" & segText & "Weight>"
                         sw.WriteLine(vline)

@@ -539,7 +539,7 @@ Partial Public Class Class_eRechnung
                         pv_expl = "Der Name (Rechnungsleger) nicht eingegeben."
                         Class_h_log.write_log(True, vlog_file, vlog_table, True, "check_eRechnung", pfeldname, pv_expl)
                         status_fehler_show(pv_expl, True)
-                        f.TabControl0.SelectedIndex = 1
+                        f.TabControl0.SelectedIndex = 3
                         pc.Focus()
                         pc.BackColor = vfokus_backcolor
                         Exit Function
@@ -624,7 +624,7 @@ Partial Public Class Class_eRechnung
                                 pv_expl = "Der eMail-Adresse (Rechnungsleger) ist ungültig."
                                 Class_h_log.write_log(True, vlog_file, vlog_table, True, "check_eRechnung", pfeldname, pv_expl)
                                 status_fehler_show(pv_expl, True)
-                                f.TabControl0.SelectedIndex = 1
+                                f.TabControl0.SelectedIndex = 3
                                 pc.Focus()
                                 pc.BackColor = vfokus_backcolor
                                 Exit Function
@@ -660,7 +660,7 @@ Partial Public Class Class_eRechnung
                             pv_expl = pError
                             Class_h_log.write_log(True, vlog_file, vlog_table, True, "check_eRechnung", pfeldname, pv_expl)
                             status_fehler_show(pv_expl, True)
-                            f.TabControl0.SelectedIndex = 1
+                            f.TabControl0.SelectedIndex = 3
                             pc.Focus()
                             pc.BackColor = vfokus_backcolor
                             Exit Function
@@ -686,7 +686,7 @@ Partial Public Class Class_eRechnung
                             pv_expl = pError
                             Class_h_log.write_log(True, vlog_file, vlog_table, True, "check_eRechnung", pfeldname, pv_expl)
                             status_fehler_show(pv_expl, True)
-                            f.TabControl0.SelectedIndex = 1
+                            f.TabControl0.SelectedIndex = 3
                             pc.Focus()
                             pc.BackColor = vfokus_backcolor
                             Exit Function
@@ -710,7 +710,7 @@ Partial Public Class Class_eRechnung
                             pv_expl = pError
                             Class_h_log.write_log(True, vlog_file, vlog_table, True, "check_eRechnung", pfeldname, pv_expl)
                             status_fehler_show(pv_expl, True)
-                            f.TabControl0.SelectedIndex = 1
+                            f.TabControl0.SelectedIndex = 3
                             pc.Focus()
                             pc.BackColor = vfokus_backcolor
                             Exit Function

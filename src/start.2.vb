@@ -190,6 +190,14 @@ Partial Public Class start
         End Try
     End Sub
 
+    Private Sub SOAP_send_response_btn_Click(sender As Object, e As EventArgs) Handles SOAP_send_response_btn.Click
+        Try
+            If Len(SOAP_send_response.Text) = 0 Then Exit Sub
+            Class_h.shell_run_short(SOAP_send_response.Text, True, "")
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Sub pdf_datei_btn_Click(sender As Object, e As EventArgs) Handles pdf_datei_btn.Click
         Dim class_eRechnung As New Class_eRechnung
         Dim dlgFile As New OpenFileDialog  'In eine Datei wählen ein Objekt vom Typ: OpenFileDialog (.dll Datei verweisung)
@@ -249,7 +257,7 @@ Partial Public Class start
         End Try
     End Sub
 
-    Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Try
             System.Diagnostics.Process.Start("https://www.erb.gv.at/erb?p=info_erb")
         Catch ex As Exception
