@@ -566,7 +566,7 @@ Partial Public Class Class_eRechnung
                                     End Select
                                 Next
                             Case xnamespace & "Comment"
-                                dr_erechnung.Item("Payment_Comment") = xnode_instance(0).ChildNodes(xi).InnerText
+                                dr_erechnung.Item("PaymentConditions_Comment") = xnode_instance(0).ChildNodes(xi).InnerText
                         End Select
                     Next
                 Else
