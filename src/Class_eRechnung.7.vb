@@ -343,6 +343,7 @@ Partial Public Class Class_eRechnung
          Dim xhttp_response_content As String
          Try
             xhttp_response_content = xhttp_response_read.ReadToEnd()
+            xhttp_response.Close()
          Catch ex As Exception
             xtext = "HTTP Response (ReadToEnd): " & Err.Description
             Call write_log(True, vlog_file, vlog_table, True, "xml_send()", "Response", xtext)

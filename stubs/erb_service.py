@@ -2,7 +2,7 @@
 """Stand-in for the federal e-invoice SOAP service (deliverInvoice), which can't be had here.
 
 A small local server on 127.0.0.1. It reads the SOAP envelope that xml_send builds, checks the
-WS-Security account against the one it was started with (a wrong one is refused with HTTP 401),
+WS-Security account against the one it was started with (a wrong one is refused with HTTP 403),
 decodes the Base64 invoice and checks it (well-formed, root Invoice in an ebInterface namespace,
 the elements an invoice must have), and answers with deliverInvoiceInvoiceOutput: an Error with
 one ErrorDetail per finding (plus InfoInvoiceNumber), or Success with a new DocumentID. Accepted
@@ -58,7 +58,7 @@ class Handler(BaseHTTPRequestHandler):
         except ET.ParseError:
             return self.reply(400, b"envelope is not well-formed XML")
         if (env.findtext(".//%sUsername" % WSSE) != opts.user or env.findtext(".//%sPassword" % WSSE) != opts.password):
-            return self.reply(401, b"Unauthorized")
+            return self.reply(403, b"Forbidden: wrong user or password")
         request = env.find(".//%sdeliverInvoiceInvoiceInput" % ERB)
         if request is None or request.find(ERB + "Invoice") is None:
             return self.reply(400, b"no deliverInvoiceInvoiceInput")
@@ -85,10 +85,14 @@ class Handler(BaseHTTPRequestHandler):
                     fh.write(content)
         self.reply(200, answer("<Success><DocumentID>%s</DocumentID></Success>" % document_id))
 
+    def log_message(self, *args):
+        pass
+
     def reply(self, status, content):
         self.send_response(status)
         self.send_header("Content-Type", "text/xml; charset=UTF-8")
         self.send_header("Content-Length", str(len(content)))
+        self.send_header("Connection", "close")
         self.end_headers()
         self.wfile.write(content)
 

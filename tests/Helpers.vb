@@ -164,7 +164,7 @@ Public Module Helpers
 End Module
 
 ' Once for all tests: the desktop's opener ("xdg-open") becomes a script that records what it is
-' handed, and the service stand-in runs on this machine for the settings in app.config.
+' handed, and the service stand-in runs on this machine, where both endpoint settings point.
 <SetUpFixture>
 Public Class Setup
     Private service As Process
@@ -179,6 +179,9 @@ Public Class Setup
         If Directory.Exists(store_dir) Then Directory.Delete(store_dir, True)
         service = Process.Start("python3", "'" & program_dir & "erb_service.py' --port 18089 --user test --password geheim --store '" & store_dir & "'")
         Threading.Thread.Sleep(1500)
+        Dim xsettings = Global.eRechnung.My.MySettings.Default
+        xsettings("eRechnung_at_gv_erb_test_WSInvoiceDeliveryService") = "http://127.0.0.1:18089/at.gv.bmf.erb.test/V2"
+        xsettings("eRechnung_at_gv_erb_WSInvoiceDeliveryService") = "http://127.0.0.1:18089/at.gv.bmf.erb/V2"
     End Sub
 
     <OneTimeTearDown>
@@ -186,3 +189,22 @@ Public Class Setup
         If Not service.HasExited Then service.Kill()
     End Sub
 End Class
+
+Public Module TestData
+    ' A small ebInterface 5.0 invoice; xitems holds its ListLineItem elements.
+    Public Function ebinterface_5(ByVal xnumber As String, ByVal xitems As String) As String
+        Return "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf &
+            "<Invoice xmlns=""http://www.ebinterface.at/schema/5p0/"" GeneratingSystem=""Test"" DocumentType=""Invoice"" InvoiceCurrency=""EUR"" Language=""ger"">" &
+            "<InvoiceNumber>" & xnumber & "</InvoiceNumber><InvoiceDate>" & Format(Date.Today, "yyyy-MM-dd") & "</InvoiceDate>" &
+            "<Delivery><Date>" & Format(Date.Today, "yyyy-MM-dd") & "</Date></Delivery>" &
+            "<Biller><VATIdentificationNumber>ATU12345678</VATIdentificationNumber><Address><Name>Muster GmbH</Name><Street>Hauptstraße 1</Street>" &
+            "<Town>Wien</Town><ZIP>1010</ZIP><Country CountryCode=""AT"">Österreich</Country><Email>office@muster.at</Email></Address>" &
+            "<InvoiceRecipientsBillerID>4711</InvoiceRecipientsBillerID></Biller>" &
+            "<InvoiceRecipient><VATIdentificationNumber>00000000</VATIdentificationNumber><Address><Name>Kunde AG</Name><Street>Ring 2</Street>" &
+            "<Town>Graz</Town><ZIP>8010</ZIP><Country CountryCode=""AT"">Österreich</Country></Address><Contact><Name>Frau Berger</Name></Contact></InvoiceRecipient>" &
+            "<Details><ItemList>" & xitems & "</ItemList></Details>" &
+            "<TotalGrossAmount>13.20</TotalGrossAmount><PayableAmount>13.20</PayableAmount>" &
+            "<PaymentMethod><UniversalBankTransaction><BeneficiaryAccount><BIC>BKAUATWW</BIC><IBAN>AT611904300234573201</IBAN></BeneficiaryAccount></UniversalBankTransaction></PaymentMethod>" &
+            "<PaymentConditions><DueDate>" & Format(Date.Today.AddDays(30), "yyyy-MM-dd") & "</DueDate><Comment>Danke</Comment></PaymentConditions></Invoice>"
+    End Function
+End Module
