@@ -364,12 +364,23 @@ Partial Class start
         Me.Speichern_btn.UseVisualStyleBackColor = True
         Me.Speichern_btn.Visible = False
         '
+        'e_save
+        '
+        Me.e_save.Image = My.Resources.Resources.disk_blue
+        Me.e_save.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.e_save.Location = New System.Drawing.Point(1070, 8)
+        Me.e_save.Name = "e_save"
+        Me.e_save.Size = New System.Drawing.Size(40, 40)
+        Me.e_save.TabIndex = 8
+        Me.e_save.UseVisualStyleBackColor = True
+        Me.e_save.Visible = False
+        '
         'Speichern_text
         '
         Me.Speichern_text.Location = New System.Drawing.Point(1005, 52)
         Me.Speichern_text.Name = "Speichern_text"
         Me.Speichern_text.Size = New System.Drawing.Size(160, 16)
-        Me.Speichern_text.TabIndex = 8
+        Me.Speichern_text.TabIndex = 9
         Me.Speichern_text.Text = "Änderungen speichern"
         Me.Speichern_text.TextAlign = System.Drawing.ContentAlignment.TopRight
         Me.Speichern_text.Visible = False
@@ -380,7 +391,7 @@ Partial Class start
         Me.ü_re.Location = New System.Drawing.Point(12, 42)
         Me.ü_re.Name = "ü_re"
         Me.ü_re.Size = New System.Drawing.Size(400, 18)
-        Me.ü_re.TabIndex = 9
+        Me.ü_re.TabIndex = 10
         Me.ü_re.Text = "keine Rechnung gewählt"
         '
         'ü_re_empfänger
@@ -388,7 +399,7 @@ Partial Class start
         Me.ü_re_empfänger.Location = New System.Drawing.Point(12, 62)
         Me.ü_re_empfänger.Name = "ü_re_empfänger"
         Me.ü_re_empfänger.Size = New System.Drawing.Size(400, 16)
-        Me.ü_re_empfänger.TabIndex = 10
+        Me.ü_re_empfänger.TabIndex = 11
         Me.ü_re_empfänger.Text = ""
         '
         'ü_re_betrag
@@ -397,7 +408,7 @@ Partial Class start
         Me.ü_re_betrag.Location = New System.Drawing.Point(420, 42)
         Me.ü_re_betrag.Name = "ü_re_betrag"
         Me.ü_re_betrag.Size = New System.Drawing.Size(300, 18)
-        Me.ü_re_betrag.TabIndex = 11
+        Me.ü_re_betrag.TabIndex = 12
         Me.ü_re_betrag.Text = ""
         '
         'ü_xml
@@ -405,7 +416,7 @@ Partial Class start
         Me.ü_xml.Location = New System.Drawing.Point(420, 62)
         Me.ü_xml.Name = "ü_xml"
         Me.ü_xml.Size = New System.Drawing.Size(400, 16)
-        Me.ü_xml.TabIndex = 12
+        Me.ü_xml.TabIndex = 13
         Me.ü_xml.Text = ""
         '
         'TabControl0
@@ -420,7 +431,7 @@ Partial Class start
         Me.TabControl0.Name = "TabControl0"
         Me.TabControl0.SelectedIndex = 0
         Me.TabControl0.Size = New System.Drawing.Size(1156, 580)
-        Me.TabControl0.TabIndex = 13
+        Me.TabControl0.TabIndex = 14
         '
         'TabPage1
         '
@@ -1783,7 +1794,6 @@ Partial Class start
         Me.TabPage6.Controls.Add(Me.GroupBox11)
         Me.TabPage6.Controls.Add(Me.GroupBox10)
         Me.TabPage6.Controls.Add(Me.GroupBox12)
-        Me.TabPage6.Controls.Add(Me.e_save)
         Me.TabPage6.Location = New System.Drawing.Point(4, 22)
         Me.TabPage6.Name = "TabPage6"
         Me.TabPage6.Size = New System.Drawing.Size(1148, 554)
@@ -2301,23 +2311,12 @@ Partial Class start
         Me.e_FooterDescription.Size = New System.Drawing.Size(335, 80)
         Me.e_FooterDescription.TabIndex = 3
         '
-        'e_save
-        '
-        Me.e_save.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.e_save.Location = New System.Drawing.Point(780, 255)
-        Me.e_save.Name = "e_save"
-        Me.e_save.Size = New System.Drawing.Size(200, 32)
-        Me.e_save.TabIndex = 5
-        Me.e_save.Text = "Einstellungen speichern"
-        Me.e_save.UseVisualStyleBackColor = True
-        Me.e_save.Visible = False
-        '
         'Status
         '
         Me.Status.Location = New System.Drawing.Point(12, 672)
         Me.Status.Name = "Status"
         Me.Status.Size = New System.Drawing.Size(700, 16)
-        Me.Status.TabIndex = 14
+        Me.Status.TabIndex = 15
         Me.Status.Text = ""
         '
         'status_fehler
@@ -2326,7 +2325,7 @@ Partial Class start
         Me.status_fehler.Location = New System.Drawing.Point(12, 692)
         Me.status_fehler.Name = "status_fehler"
         Me.status_fehler.Size = New System.Drawing.Size(1040, 40)
-        Me.status_fehler.TabIndex = 15
+        Me.status_fehler.TabIndex = 16
         Me.status_fehler.Text = ""
         '
         'Detail_ID
@@ -2446,6 +2445,7 @@ Partial Class start
         Me.Controls.Add(Me.bearbeiten_btn)
         Me.Controls.Add(Me.bearbeiten_text)
         Me.Controls.Add(Me.Speichern_btn)
+        Me.Controls.Add(Me.e_save)
         Me.Controls.Add(Me.Speichern_text)
         Me.Controls.Add(Me.ü_re)
         Me.Controls.Add(Me.ü_re_empfänger)

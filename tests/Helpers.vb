@@ -77,8 +77,8 @@ Public Module Helpers
                 Dim xtext As FieldInfo = frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 dialogs.Add(frm.Text & ": " & If(xtext Is Nothing, "", CStr(xtext.GetValue(frm))))
                 frm.DialogResult = If(answers.Count > 0, CType(answers.Dequeue(), DialogResult), DialogResult.OK)
-            ElseIf frm.GetType.Name = "FileDialogForm" Then
-                Dim xcombo As ComboBox = all_controls(frm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+            ElseIf frm.GetType.Name = "DialogForm" AndAlso answers.Count > 0 AndAlso TypeOf answers.Peek() Is String Then
+                Dim xcombo As ComboBox = all_controls(frm).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
                 xcombo.Text = CStr(answers.Dequeue())
                 all_controls(frm).OfType(Of Button).First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("ffnen")).PerformClick()
             End If
@@ -112,7 +112,7 @@ Public Module Helpers
         vreadonly = True : vedit = False : vsilent = False
         vargument_ID = 0 : vargument_XML = "" : vargument_send = False : vspecialversion = ""
         Environment.ExitCode = 0
-        dialogs.Clear()
+        dialogs.Clear() : answers.Clear()
         f = New start : f_detail = New Detail : f_neu = New eRechnung_neu
         Dim app As Object = Type.GetType("eRechnung.My.MyProject, eRechnung").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         app.GetType.GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)(xargs))
@@ -136,6 +136,7 @@ Public Module Helpers
         with_dialogs(AddressOf Allgemein.main)
         t.Stop()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        If answers.Count > 0 Then Throw New Exception(answers.Count & " answers left: no dialog asked for them (" & String.Join("|", dialogs) & ")")
     End Sub
 
     ' Lets the message loop run for a while (timers, late events).
