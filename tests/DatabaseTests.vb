@@ -22,6 +22,15 @@ Public Class DatabaseTests
     End Sub
 
     <Test>
+    Public Sub stored_special_version_is_refused()
+        db_sql("UPDATE einstellungen SET specialversion = ?", "U2FsdGVkX1+verschluesselt")
+        Assert.IsTrue(start_01())
+        Assert.IsTrue(start_05())
+        Assert.AreEqual("", vspecialversion)
+        StringAssert.Contains("start_05();Start;specialversion ungültig", IO.File.ReadAllText(vlog_file_name))
+    End Sub
+
+    <Test>
     Public Sub missing_database_stops_start()
         IO.File.Delete(db_file)
         dialogs.Clear()
