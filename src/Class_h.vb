@@ -40,10 +40,12 @@ Public Class Class_h
     Public Shared Function shell_run_short(ByVal xfile As String, ByVal xmeldung As Boolean, ByVal xargs As String) As Boolean
         shell_run_short = False
         Try
-            Dim xstart As New System.Diagnostics.ProcessStartInfo(xfile, xargs) With {.UseShellExecute = True}
-            ' Outside Windows the desktop's opener is xdg-open (Mono's shell execute does not reach it).
-            If Environment.OSVersion.Platform = PlatformID.Unix Then xstart = New System.Diagnostics.ProcessStartInfo("xdg-open", """" & xfile & """") With {.UseShellExecute = False}
-            System.Diagnostics.Process.Start(xstart)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                ' Outside Windows the desktop's opener is xdg-open (Mono's shell execute does not reach it).
+                System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("xdg-open", """" & xfile & """") With {.UseShellExecute = False})
+            Else
+                System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(xfile, xargs) With {.UseShellExecute = True})
+            End If
             shell_run_short = True
         Catch ex As Exception
             error_description = Err.Description
