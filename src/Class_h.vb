@@ -41,8 +41,9 @@ Public Class Class_h
         shell_run_short = False
         Try
             If Environment.OSVersion.Platform = PlatformID.Unix Then
-                ' Outside Windows the desktop's opener is xdg-open (Mono's shell execute does not reach it).
-                System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("xdg-open", """" & xfile & """") With {.UseShellExecute = False})
+                ' Outside Windows the desktop's opener is xdg-open (Mono's shell execute does not reach it);
+                ' it gets the path with "/", since MONO_IOMAP maps "\" only for Mono's own file calls.
+                System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("xdg-open", """" & Replace(xfile, "\", "/") & """") With {.UseShellExecute = False})
             Else
                 System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(xfile, xargs) With {.UseShellExecute = True})
             End If

@@ -245,21 +245,21 @@ Partial Public Class start
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://www.usp.gv.at")
+            Class_h.shell_run_short("https://www.usp.gv.at", False, "")
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://test.erb.gv.at/erb?p=soap_tester")
+            Class_h.shell_run_short("https://test.erb.gv.at/erb?p=soap_tester", False, "")
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://www.erb.gv.at/erb?p=info_erb")
+            Class_h.shell_run_short("https://www.erb.gv.at/erb?p=info_erb", False, "")
         Catch ex As Exception
         End Try
     End Sub

@@ -11,19 +11,19 @@ Partial Public Class start
     ''' </summary>
     Private Sub LinkLabel4_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel4.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://test.erb.gv.at/erb?p=info_channel_testupload")
+            Class_h.shell_run_short("https://test.erb.gv.at/erb?p=info_channel_testupload", False, "")
         Catch ex As Exception
 
         End Try
     End Sub
 
     Private Sub LinkLabel5_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel5.LinkClicked
-        System.Diagnostics.Process.Start("https://www.wko.at/service/netzwerke/ebinterface-aktuelle-version-xml-rechnungsstandard.html")
+        Class_h.shell_run_short("https://www.wko.at/service/netzwerke/ebinterface-aktuelle-version-xml-rechnungsstandard.html", False, "")
     End Sub
 
     Private Sub LinkLabel6_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel6.LinkClicked
         Try
-            System.Diagnostics.Process.Start("http://www.software-vendor.example/tools/erechnung/doku/ebInvoice_6p0.pdf")
+            Class_h.shell_run_short("http://www.software-vendor.example/tools/erechnung/doku/ebInvoice_6p0.pdf", False, "")
         Catch ex As Exception
 
         End Try
@@ -31,7 +31,7 @@ Partial Public Class start
 
     Private Sub LinkLabel7_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel7.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://www.erb.gv.at/erb")
+            Class_h.shell_run_short("https://www.erb.gv.at/erb", False, "")
         Catch ex As Exception
 
         End Try
@@ -289,7 +289,7 @@ Partial Public Class start
 
     Private Sub LinkLabel9_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel9.LinkClicked
         Try
-            System.Diagnostics.Process.Start("http://www.software-vendor.example/tools/erechnung/erechnung.htm")
+            Class_h.shell_run_short("http://www.software-vendor.example/tools/erechnung/erechnung.htm", False, "")
         Catch ex As Exception
 
         End Try
@@ -319,7 +319,7 @@ Partial Public Class start
 
     Private Sub LinkLabel10_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel10.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://www.erb.gv.at/erb?p=info_erb")
+            Class_h.shell_run_short("https://www.erb.gv.at/erb?p=info_erb", False, "")
         Catch ex As Exception
 
         End Try
@@ -327,7 +327,7 @@ Partial Public Class start
 
     Private Sub LinkLabel8_LinkClicked_1(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel8.LinkClicked
         Try
-            System.Diagnostics.Process.Start("https://service.ebinterface.at/")
+            Class_h.shell_run_short("https://service.ebinterface.at/", False, "")
         Catch ex As Exception
 
         End Try

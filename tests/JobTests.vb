@@ -9,7 +9,7 @@ Public Class JobTests
     <SetUp>
     Public Sub fresh()
         fresh_database()
-        If File.Exists(opened_file) Then File.Delete(opened_file)
+        File.Delete(opened_file)
     End Sub
 
     ' The user picks the invoice in the list.
@@ -291,11 +291,16 @@ Public Class JobTests
                         Assert.IsTrue(f.pdf_datei_show.Enabled)
                         click(f.pdf_datei_show)
                         Assert.AreEqual(xpdf, opened())
-                        For Each xshow In {New With {.box = f.XML_Datei, .btn = f.xml_datei_show}, New With {.box = f.SOAP_send_response, .btn = f.SOAP_send_response_btn}}
+                        ' The XML file and the response that the program wrote and sent.
+                        f.xml_create_send_rb.Checked = True
+                        click(f.xml_create_btn)
+                        For Each xshow In {New With {.btn = f.xml_datei_show, .file = "_F-1.xml"}, New With {.btn = f.SOAP_send_response_btn, .file = "_F-1_Response.xml"}}
                             File.Delete(opened_file)
-                            xshow.box.Text = program_dir & xshow.box.Name & ".xml"
                             click(xshow.btn)
-                            Assert.AreEqual(xshow.box.Text, opened())
+                            Dim xpath As String = opened()
+                            StringAssert.EndsWith("/RE_" & Format(Date.Today, "yyyyMMdd") & xshow.file, xpath)
+                            StringAssert.DoesNotContain("\", xpath)
+                            Assert.IsTrue(File.Exists(xpath), xpath)
                         Next
                     End Sub)
     End Sub
@@ -342,13 +347,22 @@ Public Class JobTests
     End Sub
 
     <Test>
-    Public Sub job17_help_links_catch_a_browser_that_cannot_start()
+    Public Sub job17_help_links_hand_their_pages_to_the_desktop_opener()
         run_program(Sub()
-                        For Each xlink In {f.LinkLabel1, f.LinkLabel2, f.LinkLabel3, f.LinkLabel4, f.LinkLabel6, f.LinkLabel7, f.LinkLabel8, f.LinkLabel9, f.LinkLabel10}
-                            raise(xlink, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(xlink.Links(0)))
+                        For Each xlink In {New With {.link = f.LinkLabel1, .url = "https://www.usp.gv.at"},
+                                           New With {.link = f.LinkLabel2, .url = "https://test.erb.gv.at/erb?p=soap_tester"},
+                                           New With {.link = f.LinkLabel3, .url = "https://www.erb.gv.at/erb?p=info_erb"},
+                                           New With {.link = f.LinkLabel4, .url = "https://test.erb.gv.at/erb?p=info_channel_testupload"},
+                                           New With {.link = f.LinkLabel5, .url = "https://www.wko.at/service/netzwerke/ebinterface-aktuelle-version-xml-rechnungsstandard.html"},
+                                           New With {.link = f.LinkLabel6, .url = "http://www.software-vendor.example/tools/erechnung/doku/ebInvoice_6p0.pdf"},
+                                           New With {.link = f.LinkLabel7, .url = "https://www.erb.gv.at/erb"},
+                                           New With {.link = f.LinkLabel8, .url = "https://service.ebinterface.at/"},
+                                           New With {.link = f.LinkLabel9, .url = "http://www.software-vendor.example/tools/erechnung/erechnung.htm"},
+                                           New With {.link = f.LinkLabel10, .url = "https://www.erb.gv.at/erb?p=info_erb"}}
+                            File.Delete(opened_file)
+                            raise(xlink.link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(xlink.link.Links(0)))
+                            Assert.AreEqual(xlink.url, opened(), xlink.link.Name)
                         Next
-                        ' LinkLabel5's handler catches nothing: the failure reaches the caller.
-                        Assert.Throws(Of TargetInvocationException)(Sub() raise(f.LinkLabel5, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LinkLabel5.Links(0))))
                     End Sub)
     End Sub
 End Class
