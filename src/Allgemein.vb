@@ -178,10 +178,11 @@ Module Allgemein
                 End If
         End Select
         ' The database is opened and closed once as a reachability check. A failure is reported in
-        ' a message box, but start_01 still returns True afterwards.
+        ' a message box and stops startup.
         If v_db_typ > 0 Then
             If db_open() = False Then
                 MsgBox("Auf die Datenbank '" & v_db_name & "' kann nicht zugegriffen werden (" & error_description & ").", MsgBoxStyle.Critical, vcaption)
+                Exit Function
             End If
             db_close()
         End If

@@ -24,6 +24,7 @@ Public Class Class_Allgemein
         ' The window is clipped to the rounded path, so the corners outside the arcs are not
         ' shown.
         f.Region = New Region(graphpath)
+        graphpath.Dispose()
         ' Every WhiteSmoke pixel becomes transparent. The WhiteSmoke strips at the shadow corners
         ' therefore disappear, while the DarkGray strips on the bottom and right edges stay
         ' visible as a shadow.
@@ -38,6 +39,8 @@ Public Class Class_Allgemein
         rc = New Rectangle(f.Width - voffset_schatten, voffset_schatten, f.Width, f.Height)
         Dim lgr2 As New System.Drawing.Drawing2D.LinearGradientBrush(rc, System.Drawing.Color.DarkGray, System.Drawing.Color.WhiteSmoke, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
         e.Graphics.FillRectangle(Brushes.DarkGray, rc)
+        lgr.Dispose()
+        lgr2.Dispose()
 
     End Sub
     Public Function instr_count(ByVal xtext As String, ByVal xzeichen As String) As Integer
@@ -243,10 +246,12 @@ Public Class Class_Allgemein
 
         Dim prueftotal As Decimal
 
-        ' The expanded number must fit in a Decimal (at most 28 to 29 digits). If it has more
-        ' digits or is empty, CDec fails and prueftotal stays 0, so the check below reports a
+        ' The expanded number can have more digits than a Decimal holds, so the remainder is
+        ' taken digit by digit. An empty number leaves prueftotal 0, so the check below reports a
         ' Prüfsumme error.
-        prueftotal = CDec(bank_and_konto_mod97)
+        For Each xziffer As Char In bank_and_konto_mod97
+            prueftotal = (prueftotal * 10 + Val(xziffer)) Mod 97
+        Next
         xpruefsumme = prueftotal Mod 97
 
         ' An IBAN is valid only when the rearranged number mod 97 equals 1.

@@ -25,7 +25,7 @@ Partial Public Class Class_eRechnung
             ' --------------------------------------------------------------------------------------------------------------------------
             ' Nur die acht Ziffern
 
-            If Not (IsNumeric(xuid)) Then
+            If Not (xuid Like "########") Then
                 xerror_text = "Die UID-Nummer ' " & xuid & " ist ungültig (nicht numerisch)."
 
                 eRechnung_UID = ""
@@ -51,7 +51,7 @@ Partial Public Class Class_eRechnung
         ' --------------------------------------------------------------------------------------------------------------------------
         ' Die 11-stellige UID muss ab der vierten Stelle numerisch sein
 
-        If Not (IsNumeric(Mid(xuid, 4))) Then
+        If Not (Mid(xuid, 4) Like "########") Then
             xerror_text = "Die UID-Nummer ' " & xuid & " ist ungültig (letzten 8 Stellen nicht numerisch)."
 
             eRechnung_UID = ""

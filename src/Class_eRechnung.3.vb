@@ -37,9 +37,10 @@ Partial Public Class Class_eRechnung
             xdatei_f = Class_h_file.filename_get(xdatei)
 
             Class_h.error_description = ""
-            ' Matching is done on the file name alone, anywhere in the stored path, so the same
-            ' file imported from another folder counts as already imported. Single quotes are
-            ' doubled so the name stays inside the SQL string literal.
+            ' Matching is done on the file name alone, so the same file imported from another
+            ' folder counts as already imported. Single quotes are doubled so the name stays inside
+            ' the SQL string literal. A stored path that holds the name only as part of a longer
+            ' file name is dropped below.
             dt_eRechnung = Class_h_db.db_to_dt("select * from eRechnung where XML_Datei like '%" & Replace(xdatei_f, "'", "''") & "%'", True, "")
             If Class_h.error_description <> "" Then
                 xfehlertext = "Beim Prüfen bisher importierter Rechnungen ist ein Fehler aufgetreten " &
@@ -48,6 +49,9 @@ Partial Public Class Class_eRechnung
                 Call status_fehler_show(xfehlertext, True)
                 Exit Try
             Else
+                For Each xrow As DataRow In dt_eRechnung.Select()
+                    If LCase(Class_h_file.filename_get(xrow("XML_Datei"))) <> LCase(xdatei_f) Then dt_eRechnung.Rows.Remove(xrow)
+                Next
                 If dt_eRechnung.Rows.Count > 0 Then
                     ' DefaultButton2 makes "No" the default answer, so pressing Enter keeps the
                     ' existing import. "No" leaves through Exit Try and the function returns
@@ -120,11 +124,10 @@ Partial Public Class Class_eRechnung
                 If xnode.Count > 0 Then
                     For xj As Integer = 0 To xnode(0).Attributes.Count - 1
                         xname_value = "xmlns"
-                        ' Only an unprefixed declaration (xmlns="...") has the LocalName "xmlns".
-                        ' A prefixed declaration such as xmlns:eb has the LocalName "eb". With a
-                        ' prefixed root, xversion therefore keeps its default of 4 and
-                        ' ebInterface_Version stays unset.
-                        If xnode(0).Attributes(xj).LocalName = xname_value Then
+                        ' An unprefixed declaration (xmlns="...") has the LocalName "xmlns", a
+                        ' prefixed one such as xmlns:eb has the Prefix "xmlns". Declarations of
+                        ' other namespaces match none of the cases below.
+                        If xnode(0).Attributes(xj).LocalName = xname_value OrElse xnode(0).Attributes(xj).Prefix = xname_value Then
                             Select Case xnode(0).Attributes(xj).Value
                                 Case "http://www.ebinterface.at/schema/4p0/"
                                     dr_erechnung.Item("ebInterface_Version") = "4.0"
@@ -224,19 +227,19 @@ Partial Public Class Class_eRechnung
                 xname_value = "Delivery"
                 xnode = XmlDoc.GetElementsByTagName(xnamespace & xname_value)
                 If xnode.Count > 0 Then
-                    ' Only the first child of Delivery is checked for a single Date or a Period.
-                    If xnode(0).ChildNodes(0).Name = xnamespace & "Date" Then
-                        xvalue = xnode(0).ChildNodes(0).InnerText
+                    ' Delivery holds either a single Date or a Period, after an optional DeliveryID.
+                    If xnode(0)(xnamespace & "Date") IsNot Nothing Then
+                        xvalue = xnode(0)(xnamespace & "Date").InnerText
                         Dim xvalue_split() As String = Split(xvalue, "-")
                         dr_erechnung.Item("Delivery_Date") = CDate(xvalue_split(2) & "." & xvalue_split(1) & "." & xvalue_split(0))
                     End If
-                    If xnode(0).ChildNodes(0).Name = xnamespace & "Period" Then
+                    If xnode(0)(xnamespace & "Period") IsNot Nothing Then
                         ' The first two children of Period are taken as the start and end dates,
                         ' in that order. The start date goes into Delivery_Date.
-                        xvalue = xnode(0).ChildNodes(0).ChildNodes(0).InnerText
+                        xvalue = xnode(0)(xnamespace & "Period").ChildNodes(0).InnerText
                         Dim xvalue_split() As String = Split(xvalue, "-")
                         dr_erechnung.Item("Delivery_Date") = CDate(xvalue_split(2) & "." & xvalue_split(1) & "." & xvalue_split(0))
-                        xvalue = xnode(0).ChildNodes(0).ChildNodes(1).InnerText
+                        xvalue = xnode(0)(xnamespace & "Period").ChildNodes(1).InnerText
                         xvalue_split = Split(xvalue, "-")
                         dr_erechnung.Item("Delivery_ToDate") = CDate(xvalue_split(2) & "." & xvalue_split(1) & "." & xvalue_split(0))
                     End If
@@ -590,13 +593,13 @@ Partial Public Class Class_eRechnung
                     Next
                 End If
 
-                ' This takes the first Comment element in document order, wherever it sits. That
-                ' can be the one inside PaymentConditions read above.
+                ' Only the Comment directly below the root is the invoice comment, not the one
+                ' inside PaymentConditions read above.
                 xname_value = "Comment"
                 xnode = XmlDoc.GetElementsByTagName(xnamespace & xname_value)
-                If xnode.Count > 0 Then
-                    dr_erechnung.Item("Invoice_Comment") = xnode(0).ChildNodes(0).InnerText
-                End If
+                For Each xcomment As XmlNode In xnode
+                    If xcomment.ParentNode Is XmlDoc.LastChild Then dr_erechnung.Item("Invoice_Comment") = xcomment.InnerText
+                Next
 
                 ' From here on xid_eRechnung is non-zero. Any exception in a later step lets the
                 ' outer Catch delete this invoice again.
@@ -622,6 +625,7 @@ Partial Public Class Class_eRechnung
                     xfehlertext = Class_h.error_description
                     Call Class_h_log.write_log(True, vlog_file, vlog_table, True, "xml_read()", "eRechnung", xfehlertext)
                     Call status_fehler_show(xfehlertext, True)
+                    Call eRechnung_delete(xid_eRechnung)
                     Exit Try
                 End If
 
@@ -656,6 +660,7 @@ Partial Public Class Class_eRechnung
                                 xfehlertext = Class_h.error_description
                                 Call Class_h_log.write_log(True, vlog_file, vlog_table, True, "xml_read()", "XML", xfehlertext)
                                 Call status_fehler_show(xfehlertext, True)
+                                Call eRechnung_delete(xid_eRechnung)
                                 Exit Try
                             Else
                                 Dim dr_erechnung_detail As DataRow = dt_eRechnung_detail.NewRow
@@ -704,11 +709,7 @@ Partial Public Class Class_eRechnung
                                             xnode_recipient = x_node_itemlist(ii).ChildNodes(i).ChildNodes(iii).ChildNodes
                                             For xj As Integer = 0 To xnode_recipient.Count - 1
                                                 Select Case xnode_recipient(xj).Name
-                                                    ' This case is compared without the namespace
-                                                    ' prefix. It only matches when the document uses the
-                                                    ' default namespace, unlike the prefixed cases
-                                                    ' around it.
-                                                    Case "TaxPercent"
+                                                    Case xnamespace & "TaxPercent"
                                                         xvalue = xnode_recipient(xj).InnerText
                                                         dr_erechnung_detail.Item("VATRate") = CInt(Replace(xvalue, ".", ","))
                                                     Case Else
@@ -786,8 +787,10 @@ Partial Public Class Class_eRechnung
                                     xfehlertext = Class_h.error_description
                                     Call Class_h_log.write_log(True, vlog_file, vlog_table, True, "xml_read()", "eRechnung_detail", xfehlertext)
                                     Call status_fehler_show(xfehlertext, True)
-                                    ' Exit Try from inside the loops skips the rest of the import,
-                                    ' and the function returns False.
+                                    ' The invoice written so far is removed again. Exit Try from
+                                    ' inside the loops skips the rest of the import, and the
+                                    ' function returns False.
+                                    Call eRechnung_delete(xid_eRechnung)
                                     Exit Try
                                 End If
                                 dr_erechnung_detail.Item("ID") = xid_eRechnung_detail
@@ -797,6 +800,7 @@ Partial Public Class Class_eRechnung
                                     xfehlertext = Class_h.error_description
                                     Call Class_h_log.write_log(True, vlog_file, vlog_table, True, "xml_read()", "eRechnung_detail", xfehlertext)
                                     Call status_fehler_show(xfehlertext, True)
+                                    Call eRechnung_delete(xid_eRechnung)
                                     Exit Try
                                 End If
                             End If

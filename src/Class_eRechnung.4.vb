@@ -118,7 +118,7 @@ Partial Public Class Class_eRechnung
     Public Function xml_filename(ByVal xid_rechnung As Long, ByVal xresponse As Boolean) As String
 
         Dim error_text As String
-        xml_filename = False
+        xml_filename = ""
         status_show("", False)
         status_fehler_show("", True)
         error_description = ""
@@ -168,11 +168,6 @@ Partial Public Class Class_eRechnung
 
         Dim c As Control = f.GetNextControl(f, True)
         While Not c Is Nothing
-            ' c is advanced before it is used, so the first control returned above is never
-            ' processed. The last step yields Nothing, and the outer Try absorbs the exception
-            ' from c.GetType.
-            c = f.GetNextControl(c, True)
-
             Try
                 ' The match is on the exact type name, so controls derived from TextBox get no
                 ' handlers.
@@ -192,6 +187,7 @@ Partial Public Class Class_eRechnung
                 End Select
             Catch ex As Exception
             End Try
+            c = f.GetNextControl(c, True)
         End While
 
     End Function
@@ -227,8 +223,6 @@ Partial Public Class Class_eRechnung
 
         Dim c As Control = f_neu.GetNextControl(f_neu, True)
         While Not c Is Nothing
-            c = f_neu.GetNextControl(c, True)
-
             Try
                 Select Case c.GetType.Name
                     Case "TextBox"
@@ -245,6 +239,7 @@ Partial Public Class Class_eRechnung
                 End Select
             Catch ex As Exception
             End Try
+            c = f_neu.GetNextControl(c, True)
         End While
 
     End Function
@@ -253,13 +248,16 @@ Partial Public Class Class_eRechnung
 
         Dim c As Control = f_detail.GetNextControl(f_detail, True)
         While Not c Is Nothing
-            c = f_detail.GetNextControl(c, True)
-
             Try
                 Select Case c.GetType.Name
                     Case "TextBox"
                         Try
                             Dim TB As TextBox = CType(c, TextBox)
+                            ' The form can be reused, so handlers of an earlier call are removed
+                            ' first.
+                            RemoveHandler TB.KeyPress, AddressOf Controls_Handler.Handler_Detail_KeyPress
+                            RemoveHandler TB.Enter, AddressOf Controls_Handler.Handler_Enter
+                            RemoveHandler TB.Leave, AddressOf Controls_Handler.Handler_Leave
                             AddHandler TB.KeyPress, AddressOf Controls_Handler.Handler_Detail_KeyPress
                             AddHandler TB.Enter, AddressOf Controls_Handler.Handler_Enter
                             AddHandler TB.Leave, AddressOf Controls_Handler.Handler_Leave
@@ -269,6 +267,7 @@ Partial Public Class Class_eRechnung
                 End Select
             Catch ex As Exception
             End Try
+            c = f_detail.GetNextControl(c, True)
         End While
 
     End Function
@@ -304,6 +303,7 @@ Partial Public Class Class_eRechnung
             ' An open Detail form is reused, so any values already in it stay unless they are
             ' overwritten.
             If isloaded("detail") = False Then f_detail = New Detail
+            Call Controls_Handler.controls_Detail_readonly(False)
 
             ' The new line item is tied to the invoice currently shown in the main form.
             f_detail.ID_eRechnung.Text = f.ID.Text
@@ -313,8 +313,6 @@ Partial Public Class Class_eRechnung
             f_detail.speichern_text.Visible = True
 
             detail_view()
-            ' Handlers are added again on every call. If the Detail form is reused, its events are
-            ' raised once per earlier call.
             Call Detail_Controls_addHandler()
 
             f_detail.Description.BackColor = vfokus_backcolor
@@ -344,7 +342,7 @@ Partial Public Class Class_eRechnung
         tip.SetToolTip(f_detail.VATRate, "Prozentsatz UST")
         tip.SetToolTip(f_detail.LineItemAmount, "Gesamtpreis exkl. UST")
         tip.SetToolTip(f_detail.OrderID, "Bestellung (optional)")
-        tip.SetToolTip(f_detail.OrderID, "Position der Bestellung (optional)")
+        tip.SetToolTip(f_detail.OrderPositionNumber, "Position der Bestellung (optional)")
         tip.SetToolTip(f_detail.AdditionalInformation_SerialNumber, "Seriennummer (optional)")
         tip.SetToolTip(f_detail.AdditionalInformation_ChargeNumber, "Chargenumber (optional)")
         tip.SetToolTip(f_detail.AdditionalInformation_Boxes, "Boxes (optional)")
@@ -396,7 +394,7 @@ Partial Public Class Class_eRechnung
 
             If isloaded("detail") = False Then f_detail = New Detail
             ' The detail form is locked unless the invoice is both unlocked and in edit mode.
-            If vreadonly = True Or vedit = False Then Call Controls_Handler.controls_Detail_readonly(True)
+            Call Controls_Handler.controls_Detail_readonly(vreadonly = True Or vedit = False)
 
             With f_detail.ArticleNumberType_cbo
                 .DataSource = dt
@@ -412,9 +410,11 @@ Partial Public Class Class_eRechnung
 
                 Try
 
-                    ' Null fields are skipped, not cleared. On a reused form they keep whatever
-                    ' value they had before.
-                    If IsDBNull(dt_eRechnung_detail.Rows(0).Item(feldname)) = False Then
+                    ' Null fields are emptied, so a reused form keeps nothing of the item shown
+                    ' before.
+                    If IsDBNull(dt_eRechnung_detail.Rows(0).Item(feldname)) Then
+                        If f_detail.Controls.Item(feldname) IsNot Nothing Then f_detail.Controls.Item(feldname).Text = ""
+                    Else
                         ' Each control is found by a name equal to the column caption. A missing
                         ' control makes the Text assignment fail, which is reported below for that
                         ' field while the loop continues.

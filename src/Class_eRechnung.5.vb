@@ -171,12 +171,14 @@ Partial Public Class Class_eRechnung
             ' Only the position grid is refreshed, with the saved position selected.
             eRechnung_betrag_aktualisieren(xID_eRechnung, False)
             eRechnung_show_detail(xID_eRechnung, xID)
+            detail_save = True
 
         Catch ex As Exception
-            ' This catch only logs, so after an exception the form still closes and the saved
-            ' status is shown. Only the validation and save-step exits above keep the form open.
+            ' Like the exits above, an exception keeps the form open and shows the error.
             xfehler = Err.Description
             write_log(True, vlog_file, vlog_table, True, "detail_save()", "save", xfehler)
+            status_fehler_show(xfehler, True)
+            Exit Function
         End Try
         f_detail.Close()
         status_show("Position wurde gespeichert", False)

@@ -97,8 +97,9 @@ Partial Public Class Class_eRechnung
 
                     ' The handler is attached after Text is set, so filling the field does not
                     ' fire it on the first load. A control that is not a TextBox fails this
-                    ' cast after its text was already set, and the failure is logged. A later
-                    ' load adds the handler again.
+                    ' cast after its text was already set, and the failure is logged. The
+                    ' handler of an earlier load is removed first.
+                    RemoveHandler CType(xctrl, TextBox).TextChanged, AddressOf einstellungen_txt_changed
                     AddHandler CType(xctrl, TextBox).TextChanged, AddressOf einstellungen_txt_changed
 
 weiter:
@@ -123,6 +124,7 @@ weiter:
             Catch ex As Exception
 
             End Try
+            einstellungen_load = True
 
         Catch ex As Exception
             Dim xerror As String
@@ -346,6 +348,7 @@ weiter:
 
             status_show("Einstellungen wurden gespeichert", False)
             status_ausblenden(3)
+            einstellungen_save = True
 
         Catch ex As Exception
             Dim xerror As String
@@ -508,11 +511,11 @@ weiter:
 
         xfind = f.GetNextControl(f, True)
         Do While Not xfind Is Nothing
-            xfind = f.GetNextControl(xfind, True)
             If xfind.Name = xname Then
                 find_control = xfind
                 Exit Function
             End If
+            xfind = f.GetNextControl(xfind, True)
         Loop
 
     End Function
@@ -542,7 +545,8 @@ weiter:
             End If
 
         Catch ex As Exception
-
+            write_log(True, vlog_file, vlog_table, True, "combo_id_rechnung_fill()", "Load", Err.Description)
+            status_fehler_show(Err.Description, True)
         End Try
 
     End Sub

@@ -375,9 +375,8 @@ Partial Public Class Class_eRechnung
          End Try
 
 
-         ' This is read without nz(). A DBNull raises an exception that the outer Catch handles,
-         ' so the function returns False after the service has already answered.
-         Dim xmail_outlook As Boolean = dt_einstellungen.Rows(0).Item("SOAP_mail_outlook")
+         ' A null flag means no mail, so the answer of the service is still recorded below.
+         Dim xmail_outlook As Boolean = nz(dt_einstellungen, 0, "SOAP_mail_outlook", False)
          Dim xmail_recipient As String = nz(dt_einstellungen, 0, "SOAP_mail_recipient", "")
          If (xmail_recipient = "") Then
             xmail_outlook = False
@@ -562,7 +561,7 @@ Partial Public Class Class_eRechnung
          ' view.
          If (xfile_response <> "") Then
             If (xresponse_DocumentID <> "") Then
-               Dim xtext_msg As String = " Es wird nun die Antwort des Webservices angezeigt."
+               Dim xtext_msg As String = ""
                If (dt_einstellungen.Rows(0).Item("SOAP_success_show_response") = True) Then
                   xtext_msg = "Es wird nun die Antwort des Webservices angezeigt."
                   xshow_response = True

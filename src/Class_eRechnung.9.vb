@@ -8,6 +8,7 @@ Partial Public Class Class_eRechnung
     Public Function xml_write(ByVal xid_eRechnung As Long, ByVal xdatei As String) As Boolean
 
         Dim segText As String
+        Dim sw As System.IO.StreamWriter = Nothing
 
         ' Every early exit below leaves this False.
         xml_write = False
@@ -53,7 +54,7 @@ Partial Public Class Class_eRechnung
             Dim file As New System.IO.FileStream(xdatei, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Write)
             ' The FileStream replaces any existing file at xdatei. UTF8 matches the encoding named
             ' in the XML declaration.
-            Dim sw As New System.IO.StreamWriter(file, encoding:=System.Text.Encoding.UTF8)
+            sw = New System.IO.StreamWriter(file, encoding:=System.Text.Encoding.UTF8)
 
             Dim vline As String
 
@@ -439,6 +440,7 @@ Partial Public Class Class_eRechnung
 
             vfield = "HeaderDescription"
             vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
+            vz = xml_replace_sonderzeichen(vz)
             vfieldl = ""
             If vz <> "" Then
                 vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
@@ -884,6 +886,7 @@ Partial Public Class Class_eRechnung
 
             vfield = "Payment_Comment"
             vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
+            vz = xml_replace_sonderzeichen(vz)
             ' Payment_Comment is written as Comment.
             vfieldl = "Payment_"
             If vz <> "" Then
@@ -1068,8 +1071,10 @@ Partial Public Class Class_eRechnung
 
         Catch ex As Exception
             ' Any exception above ends here and the function returns False. This includes a
-            ' missing invoice row and a null in a column read without nz.
+            ' missing invoice row and a null in a column read without nz. A file still open is
+            ' closed.
             status_fehler_show("Function xml_write(): " & Err.Description, True)
+            If sw IsNot Nothing Then sw.Close()
         End Try
 
     End Function

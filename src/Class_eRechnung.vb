@@ -491,11 +491,12 @@ Partial Public Class Class_eRechnung
 
                     pfeldname = "Reduction_Amount"
                     ' ust_prozentsatz returning -1 is treated as "several VAT rates on the
-                    ' invoice". Any other value is used as the single rate below.
+                    ' invoice", which only a discount rules out. Any other value is used as the
+                    ' single rate below.
                     pRabatt_max = ust_prozentsatz(xid_eRechnung)
 
                     ' nur wenn nicht verschiedene Steuersätze
-                    If pRabatt_max = -1 Then
+                    If pRabatt_max = -1 And Len(find_control(pfeldname).Text) > 0 Then
                         pv_expl = "Rabatt ist bei unterschiedlichen UST-Prozentsätzen nicht möglich."
                         Class_h_log.write_log(True, vlog_file, vlog_table, True, "check_eRechnung", pfeldname, pv_expl)
                         status_fehler_show(pv_expl, True)

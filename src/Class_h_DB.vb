@@ -97,10 +97,9 @@ Public Class class_h_db
                 xdb.Close()
             End If
             db_set_default()
+            db_close = True
         Catch ex As Exception
             db_close = False
-        Finally
-            db_close = True
         End Try
     End Function
     '//////////////////////////////// get_next_ID          //////////////////////////////
@@ -125,7 +124,7 @@ Public Class class_h_db
             Dim ll_max As Long = 0
             ll_max = get_next_id(xtabelle)
             '
-            If db_execute("INSERT INTO [" & xtabelle & "] (ID) VALUES (" & CStr(ll_max) & ")", False) > 0 Then
+            If ll_max >= 0 AndAlso db_execute("INSERT INTO [" & xtabelle & "] (ID) VALUES (" & CStr(ll_max) & ")", False) > 0 Then
                 Dim rw As DataRow = dt.NewRow()
                 rw.Item("ID") = ll_max
                 dt.Rows.Add(rw)
@@ -172,6 +171,7 @@ Public Class class_h_db
                                     "get_double()", _
                                      xsql, _
                                      Err.Description)
+            Call db_close()
         End Try
     End Function
     '//////////////////////////////// get_boolean          //////////////////////////////
@@ -207,6 +207,7 @@ Public Class class_h_db
                                     "get_boolean()", _
                                      xsql, _
                                      Err.Description)
+            Call db_close()
         End Try
     End Function
 
@@ -244,6 +245,7 @@ Public Class class_h_db
                                     "get_date()", _
                                      xsql, _
                                      Err.Description)
+            Call db_close()
 
         End Try
     End Function
@@ -282,6 +284,7 @@ Public Class class_h_db
                                     "get_sring()", _
                                      xsql, _
                                      Err.Description)
+            Call db_close()
         End Try
     End Function
 
@@ -445,7 +448,7 @@ Public Class class_h_db
                                 If IsDBNull(dt.Rows(i).Item(i2)) Then
                                     xfeldinhalt = " Null,"
                                 Else
-                                    xfeldinhalt = dt.Rows(i).Item(i2).ToString & ","
+                                    xfeldinhalt = If(xdb_typ = 2, sql_boolean(dt.Rows(i).Item(i2)), dt.Rows(i).Item(i2).ToString) & ","
                                 End If
                                 '
                             Case Else
@@ -614,7 +617,7 @@ Public Class class_h_db
 
         End Select
 
-        sql_zahl = Replace(Replace(Format(xzahl, xformat), ".", ""), ",", ".")
+        sql_zahl = xzahl.ToString(xformat, System.Globalization.CultureInfo.InvariantCulture)
     End Function
     '//////////////////////////////// sql_datum         //////////////////////////////
     '--------------------------------------------------------------------------------
@@ -632,7 +635,7 @@ Public Class class_h_db
     '--------------------------------------------------------------------------------
     Public Shared Function sql_datum_von_bis(ByVal xvon As Date, ByVal xbis As Date) As String
         sql_datum_von_bis = " BETWEEN '" & Format(xvon, "dd") & "-" & Format(xvon, "MM") & "-" & Format(xvon, "yyyy") & " 00:00:00" & "'"
-        sql_datum_von_bis = sql_datum_von_bis & " AND '" & Format(xbis, "dd") & "-" & Format(xbis, "MM") & "-" & Format(xbis, "yyyy") & "' "
+        sql_datum_von_bis = sql_datum_von_bis & " AND '" & Format(xbis, "dd") & "-" & Format(xbis, "MM") & "-" & Format(xbis, "yyyy") & " 23:59:59" & "' "
     End Function
     '//////////////////////////////// sql_datum_am-         //////////////////////////////
     '--------------------------------------------------------------------------------

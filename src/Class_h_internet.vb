@@ -27,11 +27,13 @@ Public Class Class_h_internet
                                       ByVal xembedded_image_id As String) As Boolean
         ' Every failure, including a non-numeric port or a bad address, ends in the Catch, so the
         ' function returns False and never throws.
+        Dim SmtpMail As System.Net.Mail.SmtpClient = Nothing
+        Dim MailMsg As System.Net.Mail.MailMessage = Nothing
         Try
             eMail_send = False
 
-            Dim SmtpMail As New System.Net.Mail.SmtpClient()
-            Dim MailMsg As New System.Net.Mail.MailMessage()
+            SmtpMail = New System.Net.Mail.SmtpClient()
+            MailMsg = New System.Net.Mail.MailMessage()
 
             SmtpMail.Host = xsmtp_server
             SmtpMail.Port = CInt(xsmtp_server_port)
@@ -64,18 +66,18 @@ Public Class Class_h_internet
             MailMsg.Subject = xsubject
             MailMsg.IsBodyHtml = xhtml
 
-            ' In HTML mode the HTML view is added first, and the plain view is added only when
-            ' plain text is given.
+            ' In HTML mode the plain view, when plain text is given, is added before the HTML
+            ' view: mail clients show the last view they can display.
             If xhtml = True Then
                 Dim aview As System.Net.Mail.AlternateView
                 Dim altView As System.Net.Mail.AlternateView
                 aview = System.Net.Mail.AlternateView.CreateAlternateViewFromString(xbody_html, Nothing, System.Net.Mime.MediaTypeNames.Text.Html)
-                MailMsg.AlternateViews.Add(aview)
 
                 If Not xbody_text = "" Then
                     altView = System.Net.Mail.AlternateView.CreateAlternateViewFromString(xbody_text, Nothing, System.Net.Mime.MediaTypeNames.Text.Plain)
                     MailMsg.AlternateViews.Add(altView)
                 End If
+                MailMsg.AlternateViews.Add(aview)
 
                 ' The image is linked only to the HTML view, so xembedded_image_id must match a
                 ' "cid:" reference inside xbody_html.
@@ -114,6 +116,10 @@ Public Class Class_h_internet
         Catch ex As Exception
             ' The message of the caught exception is kept for the caller, which only sees False.
             Class_h.error_description = Err.Description
+        Finally
+            ' Disposing the message also releases its views and the linked image file.
+            If MailMsg IsNot Nothing Then MailMsg.Dispose()
+            If SmtpMail IsNot Nothing Then SmtpMail.Dispose()
         End Try
     End Function
     Public Shared Function email_gültig(ByVal xemail As String, ByVal xleer_ist_gültig As Boolean) As Boolean

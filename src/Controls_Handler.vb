@@ -262,7 +262,6 @@ Module Controls_Handler
     ' GetNextControl with True walks the tab order forward, including controls inside nested
     ' containers.
     Do While Not t Is Nothing
-      t = f.GetNextControl(t, True)
       Try
         ' The exact type name is compared, so TextBox subclasses are not matched.
         Select Case t.GetType.Name
@@ -295,7 +294,7 @@ Module Controls_Handler
       Catch ex As Exception
 
       End Try
-
+      t = f.GetNextControl(t, True)
     Loop
 
   End Sub
@@ -305,7 +304,6 @@ Module Controls_Handler
     ' Für alle Objekte
     Dim t As Control = f_detail.GetNextControl(f_detail, True)
     Do While Not t Is Nothing
-      t = f_detail.GetNextControl(t, True)
       Try
         Select Case t.GetType.Name
 
@@ -331,7 +329,7 @@ Module Controls_Handler
       Catch ex As Exception
 
       End Try
-
+      t = f_detail.GetNextControl(t, True)
     Loop
 
   End Sub

@@ -109,5 +109,6 @@ Public Class Detail
         ' y = 380 lies between the footer field's bottom (349 + 23 = 372) and the save button's
         ' top (399); x up to 800 spans the whole 709-wide client area.
         e.Graphics.DrawLine(vstift, 0, 380, 800, 380) 'Von Punkt A zu Punkt B
+        vstift.Dispose()
     End Sub
 End Class

@@ -28,12 +28,12 @@ Public Class eRechnung_neu
         Class_h.error_description = ""
 
         Dim copy_eRechnung_id As Long = 0
-        ' Len used as a condition is true for any non-empty text. With no copy ID the value stays
-        ' 0, and the copy query below then looks for id 0.
-        If Len(ID_copy.Text) Then
-            copy_eRechnung_id = CInt(ID_copy.Text)
-        End If
         Try
+            ' Len used as a condition is true for any non-empty text. With no copy ID the value
+            ' stays 0, and the copy query below then looks for id 0.
+            If Len(ID_copy.Text) Then
+                copy_eRechnung_id = CInt(ID_copy.Text)
+            End If
             Dim vcontrol_id As String = "InvoiceNumber"
             ctrl = Class_h_form_controls.control_get_by_name(Me, vcontrol_id)
             ' Required fields are checked in this order: number, name, street, ZIP, town. The
@@ -303,7 +303,8 @@ Public Class eRechnung_neu
                 Exit Sub
             End If
             ' The ID is set only after the reservation has succeeded, and before the row is added
-            ' and written.
+            ' and written. From here on a failure removes the new invoice again, so a retry creates
+            ' no second one.
             nr("ID") = vID
 
             dt_eRechnung.Rows.Add(nr)
@@ -313,6 +314,7 @@ Public Class eRechnung_neu
                 Class_h_log.write_log(True, vlog_file, vlog_table, True,
                             "eRechnung_new()", "dt_to_db", vmsg)
                 Status.Text = vmsg
+                xRechnung.eRechnung_delete(vID)
                 Exit Sub
             End If
             If copy_chb.Checked Then
@@ -325,6 +327,7 @@ Public Class eRechnung_neu
                         Class_h_log.write_log(True, vlog_file, vlog_table, True,
                                 "eRechnung_new()", "db_to_dt", vmsg)
                         Status.Text = vmsg
+                        xRechnung.eRechnung_delete(vID)
                         Exit Sub
                     End If
                     For i = 0 To dt.Rows.Count - 1
@@ -336,6 +339,7 @@ Public Class eRechnung_neu
                             Class_h_log.write_log(True, vlog_file, vlog_table, True,
                                     "eRechnung_new()", "db_to_dt", vmsg)
                             Status.Text = vmsg
+                            xRechnung.eRechnung_delete(vID)
                             Exit Sub
                         End If
                         nr = dt_eRechnung_detail.NewRow()
@@ -355,6 +359,7 @@ Public Class eRechnung_neu
                                 Class_h_log.write_log(True, vlog_file, vlog_table, True, "eRechnung_new()", "Save",
                                            "xcopy=true: " & vmsg)
                                 Status.Text = vmsg
+                                xRechnung.eRechnung_delete(vID)
                                 Exit Sub
                             End Try
                         Next
@@ -369,6 +374,7 @@ Public Class eRechnung_neu
                             Class_h_log.write_log(True, vlog_file, vlog_table, True,
                                         "eRechnung_new()", "db_to_dt", vmsg)
                             Status.Text = vmsg
+                            xRechnung.eRechnung_delete(vID)
                             Exit Sub
                         End If
                         nr("ID") = vID_detail
@@ -380,6 +386,7 @@ Public Class eRechnung_neu
                             Class_h_log.write_log(True, vlog_file, vlog_table, True,
                                         "eRechnung_new()", "db_to_dt", vmsg)
                             Status.Text = vmsg
+                            xRechnung.eRechnung_delete(vID)
                             Exit Sub
                         End If
                     Next
@@ -429,5 +436,6 @@ Public Class eRechnung_neu
     Private Sub eRechnung_neu_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
         Dim blackPen As New Pen(Color.DarkGray, 1)
         e.Graphics.DrawLine(blackPen, 0, 354, 800, 354)
+        blackPen.Dispose()
     End Sub
 End Class

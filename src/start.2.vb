@@ -97,10 +97,10 @@ Partial Public Class start
         class_eRechnung.status_fehler_show("", True)
         Dim ID_eRechnung As Int64
         Dim xml_filename As String
-        ' A selection that cannot be converted to Int64 lands in the catch and is reported as no
-        ' invoice chosen.
+        ' An empty selection, or one that cannot be converted to Int64, lands in the catch and is
+        ' reported as no invoice chosen.
         Try
-            ID_eRechnung = ID_eRechnung_cbo.SelectedValue
+            ID_eRechnung = CLng(ID_eRechnung_cbo.SelectedValue.ToString)
         Catch ex As Exception
             class_eRechnung.status_fehler_show("Es wurde keine eRechnung gewählt.", True)
             Exit Sub

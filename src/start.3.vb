@@ -208,7 +208,7 @@ Partial Public Class start
         Dim xrow_index As Integer = e.RowIndex
         Dim xcol_index As Integer = e.ColumnIndex
 
-        Dim xcol_name As String = Me.Detail_DataGridView.Columns(xcol_index).Name
+        Dim xcol_name As String = cl_al.gridview_get_columname(Me.Detail_DataGridView, xcol_index)
 
         If xcol_name = "Detail_Bearbeiten" Then
             Me.Detail_DataGridView.Cursor = Cursors.Hand

@@ -56,10 +56,19 @@ Public Class DatabaseTests
         Assert.AreEqual(1234.56, dt.Rows(0)("TotalGrossAmount"))
         Assert.AreEqual(False, dt.Rows(0)("Invoice_IsDuplicate"))
         Assert.AreEqual("O´Brien & Söhne", dt.Rows(0)("Recipient_Name"))
+        Assert.AreEqual(1, class_h_db.db_to_dt("select * from eRechnung where InvoiceDate" & class_h_db.sql_datum_von_bis(#12/1/2026#, #12/24/2026#), True, "").Rows.Count)
         Assert.AreEqual(2, class_h_db.get_next_id("eRechnung"))
         Assert.AreEqual(1, class_h_db.db_execute("delete * from eRechnung where ID = 1", False))
         Class_h.error_description = ""
         Assert.AreEqual(-1, class_h_db.db_execute("delete * from keine_tabelle", False))
         Assert.AreNotEqual("", Class_h.error_description)
+        ' A culture with a decimal point writes the same number.
+        Dim xculture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Assert.AreEqual("1.50", class_h_db.sql_zahl(1.5, 2))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = xculture
+        End Try
     End Sub
 End Class

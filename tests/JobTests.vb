@@ -134,6 +134,8 @@ Public Class JobTests
     <Test>
     Public Sub job5_line_items_add_edit_delete_and_the_total_follows()
         Dim xid As Long = invoice_add("L-1")
+        Dim ximported As Long = invoice_add("L-2", {1, 1, 20}, {2, 2, 20})
+        db_sql("UPDATE eRechnung_detail SET OrderID = 'B-7' WHERE ID_eRechnung = ? AND Quantity = 1", ximported)
         run_program(Sub()
                         pick(xid)
                         click(f.bearbeiten_btn)
@@ -153,9 +155,20 @@ Public Class JobTests
                         Assert.AreEqual("36,00", f.TotalGrossAmount.Text)
                         add_item("", "1", "1", "20")
                         Assert.AreEqual("Es wurde keine Bezeichnung eingegeben.", f.status_fehler.Text)
+                        ' The open item dialog is reused: an empty field is emptied, editing unlocks it.
+                        f_detail.Close()
+                        pick(ximported)
+                        edit_item(0)
+                        Assert.AreEqual("B-7", f_detail.OrderID.Text)
+                        Assert.IsTrue(f_detail.Description.ReadOnly)
+                        edit_item(1)
+                        Assert.AreEqual("", f_detail.OrderID.Text)
+                        click(f.bearbeiten_btn)
+                        edit_item(0)
+                        Assert.IsFalse(f_detail.Description.ReadOnly)
                     End Sub)
         Assert.AreEqual(36.0, CDbl(invoice("L-1")("TotalGrossAmount")), 0.001)
-        Assert.AreEqual(30.0, CDbl(db_sql("SELECT LineItemAmount FROM eRechnung_detail").Rows(0)(0)), 0.001)
+        Assert.AreEqual(30.0, CDbl(db_sql("SELECT LineItemAmount FROM eRechnung_detail WHERE ID_eRechnung = ?", xid).Rows(0)(0)), 0.001)
     End Sub
 
     <Test>
@@ -216,7 +229,10 @@ Public Class JobTests
     Public Sub job9_create_xml_writes_the_invoice_file_and_refuses_one_without_items()
         Dim xid As Long = invoice_add("X-9", {2, 10, 20}, {1, 5.5, 20})
         Dim xempty As Long = invoice_add("X-10")
+        Dim xmixed As Long = invoice_add("X-11", {1, 10, 10}, {1, 10, 20})
+        db_sql("UPDATE eRechnung SET HeaderDescription = ? WHERE ID = ?", "Miete & Nebenkosten", xmixed)
         run_program(Sub()
+                        Assert.AreEqual("", New Class_eRechnung().xml_filename(0, False))
                         pick(xid)
                         f.xml_create_rb.Checked = True
                         click(f.xml_create_btn)
@@ -235,6 +251,14 @@ Public Class JobTests
                         f.xml_create_rb.Checked = True
                         click(f.xml_create_btn)
                         Assert.AreEqual("Die eRechnung enthält keine Positionen.", f.status_fehler.Text)
+                        ' Two VAT rates and no discount: one tax item per rate.
+                        pick(xmixed)
+                        f.xml_create_rb.Checked = True
+                        click(f.xml_create_btn)
+                        StringAssert.StartsWith("XML-Datei erstellt:", f.ü_xml.Text, f.status_fehler.Text)
+                        doc.Load(program_dir & "RE_" & Format(Date.Today, "yyyyMMdd") & "_X-11.xml")
+                        Assert.AreEqual(2, doc.SelectNodes("/eb:Invoice/eb:Tax/eb:TaxItem", ns).Count)
+                        Assert.AreEqual("Miete & Nebenkosten", doc.SelectSingleNode("//eb:Details/eb:HeaderDescription", ns).InnerText)
                     End Sub)
         Assert.IsFalse(IsDBNull(invoice("X-9")("XML_Created")))
     End Sub
@@ -244,6 +268,8 @@ Public Class JobTests
         Dim xid As Long = invoice_add("I-1", {2, 10, 20}, {1, 5.5, 20})
         db_sql("UPDATE eRechnung SET Delivery_Date = InvoiceDate")
         Dim xcopy As String = program_dir & "import_I-1.xml"
+        Dim xother As Long = invoice_add("I-0")
+        db_sql("UPDATE eRechnung SET XML_Datei = ? WHERE ID = ?", program_dir & "alt_import_I-1.xml", xother)
         Dim xfile_5 As String = program_dir & "import_I-5.xml"
         File.WriteAllText(xfile_5, ebinterface_5("I-5", "<ListLineItem><Description>Artikel</Description><Quantity Unit=""STK"">2</Quantity>" &
                           "<UnitPrice>5.5</UnitPrice><TaxRate TaxCategoryCode=""S"">20</TaxRate><LineItemAmount>11</LineItemAmount></ListLineItem>"))
@@ -255,6 +281,7 @@ Public Class JobTests
                         answer(xcopy)
                         click(f.xml_open_btn)
                         Assert.AreNotEqual(CStr(xid), f.ID.Text)
+                        StringAssert.DoesNotContain("bereits importiert", String.Join("|", dialogs))
                         Assert.AreEqual("I-1", f.InvoiceNumber.Text, f.status_fehler.Text)
                         Assert.AreEqual("Kunde AG", f.Recipient_Name.Text)
                         Assert.AreEqual("30,60", f.TotalGrossAmount.Text)
@@ -271,7 +298,8 @@ Public Class JobTests
                         Assert.AreEqual("Frau Berger", f.Recipient_Contact.Text)
                         Assert.AreEqual("Danke", f.PaymentConditions_Comment.Text)
                     End Sub)
-        Assert.AreEqual(1, db_sql("SELECT count(*) FROM eRechnung WHERE XML_Datei LIKE ?", "%import_I-1.xml").Rows(0)(0))
+        Assert.AreEqual(1, db_sql("SELECT count(*) FROM eRechnung WHERE XML_Datei LIKE ?", "%/import_I-1.xml").Rows(0)(0))
+        Assert.AreEqual(1, db_sql("SELECT count(*) FROM eRechnung WHERE ID = ?", xother).Rows(0)(0))
         Dim xitems As DataTable = db_sql("SELECT d.* FROM eRechnung_detail d JOIN eRechnung e ON e.ID = d.ID_eRechnung WHERE e.InvoiceNumber = 'I-5'")
         Assert.AreEqual(11.0, CDbl(xitems.Rows(0)("LineItemAmount")), 0.001)
         Assert.AreEqual(20.0, CDbl(xitems.Rows(0)("VATRate")), 0.001)

@@ -37,6 +37,8 @@ Public Class MainWindowTests
                         For Each xname In xnames
                             Assert.IsNotNull(cl.find_control(xname), xname)
                         Next
+                        Dim xfirst As Control = f.GetNextControl(f, True)
+                        Assert.AreSame(xfirst, cl.find_control(xfirst.Name))
                     End Sub)
     End Sub
 

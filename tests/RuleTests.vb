@@ -12,6 +12,8 @@ Public Class RuleTests
     Public Sub iban_checks_length_and_check_digits()
         Dim cl As New Class_Allgemein, xerror As String = ""
         Assert.IsTrue(cl.bank_iban("AT61 1904 3002 3457 3201", xerror))
+        ' A long IBAN whose digits do not fit in a Decimal.
+        Assert.IsTrue(cl.bank_iban("FR14 2004 1010 0505 0001 3M02 606", xerror))
         Assert.IsFalse(cl.bank_iban("AT611904300234573202", xerror))
         Assert.AreEqual("Die IBAN ist ungültig (Prüfsumme).", xerror)
         Assert.IsFalse(cl.bank_iban("AT6119043002345732", xerror))
