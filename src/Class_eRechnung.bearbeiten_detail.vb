@@ -27,7 +27,7 @@ Partial Public Class Class_eRechnung
     End Function
 
     Public Sub eRechnung_delete_btn_click()
-        Dim div_id As String = "Rechnung löschen"
+        Dim v_caption As String = "Rechnung löschen"
 
         Dim answer As Integer
         Dim err_text As String
@@ -46,15 +46,15 @@ Partial Public Class Class_eRechnung
         ' A filled SOAP_send field marks the invoice as sent, which blocks deletion with no
         ' prompt.
         If Len(f.SOAP_send.Text) > 0 Then
-            MsgBox("Die Rechnung " & RE & " wurde bereits gesendet und kann nicht gelöscht werden.", MsgBoxStyle.Critical, div_id)
+            MsgBox("Die Rechnung " & RE & " wurde bereits gesendet und kann nicht gelöscht werden.", MsgBoxStyle.Critical, v_caption)
             Exit Sub
         End If
 
         If Len(f.XML_Created.Text) > 0 Then
             ' DefaultButton2 makes "No" the default, so pressing Enter does not delete.
-            answer = MsgBox("Die XML-Datei wurde bereits erstellt." & vbNewLine & "Soll die " & RE & " gelöscht werden?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, div_id)
+            answer = MsgBox("Die XML-Datei wurde bereits erstellt." & vbNewLine & "Soll die " & RE & " gelöscht werden?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, v_caption)
         Else
-            answer = MsgBox("Soll die " & RE & " gelöscht werden?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, div_id)
+            answer = MsgBox("Soll die " & RE & " gelöscht werden?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, v_caption)
         End If
 
         If answer = vbNo Then Exit Sub

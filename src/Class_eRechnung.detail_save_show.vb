@@ -94,8 +94,8 @@ Partial Public Class Class_eRechnung
             ' Each column's Caption must match the name of a control on f_detail. If no control
             ' has that name, c is Nothing and reading c.Text throws. The catch below then reports
             ' the field by name and leaves the form open.
-            For f As Integer = 0 To dt_eRechnung_detail.Columns.Count - 1
-                xcontrol_name = dt_eRechnung_detail.Columns(f).Caption
+            For ix As Integer = 0 To dt_eRechnung_detail.Columns.Count - 1
+                xcontrol_name = dt_eRechnung_detail.Columns(ix).Caption
                 Try
                     c = f_detail.Controls(xcontrol_name)
                     Select Case xcontrol_name
@@ -306,8 +306,8 @@ Partial Public Class Class_eRechnung
             End If
             Dim xcontrol_name As String
             Dim xcontrol As Control
-            For f As Integer = 0 To dt_eRechnung.Columns.Count - 1
-                xcontrol_name = dt_eRechnung.Columns(f).Caption
+            For ix As Integer = 0 To dt_eRechnung.Columns.Count - 1
+                xcontrol_name = dt_eRechnung.Columns(ix).Caption
                 Try
                     ' If the invoice row is missing, Rows(0) throws for every column. Each column
                     ' logs its own error, and the outer catch handles the header text further

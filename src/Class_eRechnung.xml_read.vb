@@ -9,7 +9,7 @@ Partial Public Class Class_eRechnung
     Function xml_read(ByVal xdatei As String) As Boolean
         Dim xreturn As Boolean = False
         Dim xid_eRechnung As Long = 0
-        Dim xvorlage As String = "XML Datei einlesen"
+        Dim xcaption As String = "XML Datei einlesen"
         Dim xnode As XmlNodeList
         Dim xnode_recipient As XmlNodeList
         Dim xnode_instance As XmlNodeList
@@ -56,7 +56,7 @@ Partial Public Class Class_eRechnung
                     ' DefaultButton2 makes "No" the default answer, so pressing Enter keeps the
                     ' existing import. "No" leaves through Exit Try and the function returns
                     ' False.
-                    If MsgBox("Die Datei '" & xdatei_f & "' wurde bereits importiert. Soll die bereits importierte Rechnung gelöscht und erneut importiert werden?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, xvorlage) = MsgBoxResult.No Then
+                    If MsgBox("Die Datei '" & xdatei_f & "' wurde bereits importiert. Soll die bereits importierte Rechnung gelöscht und erneut importiert werden?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, xcaption) = MsgBoxResult.No Then
                         Exit Try
                     Else
                         'bereits importierte Rechnung löschen

@@ -7,13 +7,13 @@ Partial Public Class Class_eRechnung
     ''' </summary>
     Public Function xml_write(ByVal xid_eRechnung As Long, ByVal xdatei As String) As Boolean
 
-        Dim segText As String
+        Dim vprefix As String
         Dim sw As System.IO.StreamWriter = Nothing
 
         ' Every early exit below leaves this False.
         xml_write = False
 
-        segText = ""
+        vprefix = ""
 
         Try
 
@@ -44,11 +44,11 @@ Partial Public Class Class_eRechnung
             dt_eRechnung = class_h_db.db_to_dt("select * from eRechnung where id = " & xid_eRechnung, True, "")
             dt_eRechnung_detail = class_h_db.db_to_dt("select * from eRechnung_detail where id_eRechnung = " & xid_eRechnung, True, "")
 
-            Dim vi_biller_uid As String
-            Dim vstr_suchergebnis As String
+            Dim vuid_fehler As String
+            Dim vuid As String
 
-            vi_biller_uid = ""
-            vstr_suchergebnis = ""
+            vuid_fehler = ""
+            vuid = ""
 
             ' XML-File ...
             Dim file As New System.IO.FileStream(xdatei, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Write)
@@ -60,38 +60,38 @@ Partial Public Class Class_eRechnung
 
             vline = "<?xml version=""1.0"" encoding=""UTF-8""?>"
             sw.WriteLine(vline)
-            ' segText is empty throughout, so element names carry no prefix and fall into the
+            ' vprefix is empty throughout, so element names carry no prefix and fall into the
             ' default ebInterface 6.0 namespace declared here.
-            vline = "<" & segText & "Invoice xmlns=""http://www.ebinterface.at/schema/6p0/"""
+            vline = "<" & vprefix & "Invoice xmlns=""http://www.ebinterface.at/schema/6p0/"""
             sw.WriteLine(vline)
-            vline = segText & "GeneratingSystem=""eRechnung " & vversion & """"
+            vline = vprefix & "GeneratingSystem=""eRechnung " & vversion & """"
             sw.WriteLine(vline)
-            vline = segText & "DocumentType = ""Invoice"""
+            vline = vprefix & "DocumentType = ""Invoice"""
             sw.WriteLine(vline)
-            vline = segText & "InvoiceCurrency = ""EUR"""
+            vline = vprefix & "InvoiceCurrency = ""EUR"""
             sw.WriteLine(vline)
 
             ' ManualProcessing and IsDuplicate are written only when true; otherwise the attribute
             ' is left out.
             If dt_eRechnung.Rows(0).Item("Invoice_ManualProcessing") = True Then
-                vline = segText & "ManualProcessing = ""true"""
+                vline = vprefix & "ManualProcessing = ""true"""
                 sw.WriteLine(vline)
             End If
 
             If dt_eRechnung.Rows(0).Item("Invoice_IsDuplicate") = True Then
-                vline = segText & "IsDuplicate = ""true"""
+                vline = vprefix & "IsDuplicate = ""true"""
                 sw.WriteLine(vline)
             End If
 
             ' The Invoice start tag is spread over several lines and only closed here. Any further
             ' Invoice attribute has to be written before this line.
-            vline = segText & "Language=""de"">"
+            vline = vprefix & "Language=""de"">"
             sw.WriteLine(vline)
 
 
             ' Invoice_Number
             vfield = "InvoiceNumber"
-            vline = "<" & segText & vfield & ">" & dt_eRechnung.Rows(0).Item(vfield) & "</" & segText & "" & vfield & ">"
+            vline = "<" & vprefix & vfield & ">" & dt_eRechnung.Rows(0).Item(vfield) & "</" & vprefix & "" & vfield & ">"
             sw.WriteLine(vline)
 
             ' Invoice_Date
@@ -99,11 +99,11 @@ Partial Public Class Class_eRechnung
             vdatum = dt_eRechnung.Rows(0).Item(vfield)
             ' The year, two-digit month and two-digit day are joined by hyphens; every date in
             ' this file uses this form.
-            vline = "<" & segText & vfield & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & vfield & ">"
+            vline = "<" & vprefix & vfield & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & vfield & ">"
             sw.WriteLine(vline)
 
             ' Delivery
-            vline = "<" & segText & "Delivery>"
+            vline = "<" & vprefix & "Delivery>"
             sw.WriteLine(vline)
 
             vfield = "Delivery_Date"
@@ -115,17 +115,17 @@ Partial Public Class Class_eRechnung
                 vdatum = dt_eRechnung.Rows(0).Item(vfield)
                 If Not IsDBNull(dt_eRechnung.Rows(0).Item("Delivery_ToDate")) Then
 
-                    vline = "<" & segText & "Period>"
+                    vline = "<" & vprefix & "Period>"
                     sw.WriteLine(vline)
 
-                    vline = "<" & segText & "FromDate>" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & "FromDate>"
+                    vline = "<" & vprefix & "FromDate>" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & "FromDate>"
                     sw.WriteLine(vline)
 
                     vdatum = dt_eRechnung.Rows(0).Item("Delivery_ToDate")
-                    vline = "<" & segText & "ToDate>" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & "ToDate>"
+                    vline = "<" & vprefix & "ToDate>" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & "ToDate>"
                     sw.WriteLine(vline)
 
-                    vline = "</" & segText & "Period> "
+                    vline = "</" & vprefix & "Period> "
                     sw.WriteLine(vline)
 
                 Else
@@ -133,7 +133,7 @@ Partial Public Class Class_eRechnung
                     ' Replace strips the column prefix to get the element name, so "Delivery_Date"
                     ' becomes "Date" and "Biller_Street" becomes "Street". Where vfieldl is empty,
                     ' Replace returns the name unchanged.
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
             End If
@@ -149,10 +149,10 @@ Partial Public Class Class_eRechnung
             ' and ZIP are then read without nz, so they must not be null.
             If vz <> "" Then
                 ' Delivery_Address
-                vline = "<" & segText & "Address>"
+                vline = "<" & vprefix & "Address>"
                 sw.WriteLine(vline)
 
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 vfield = "Delivery_Street"
@@ -160,7 +160,7 @@ Partial Public Class Class_eRechnung
                 vz = xml_replace_sonderzeichen(vz)
 
                 vfieldl = "Delivery_"
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 vfield = "Delivery_Town"
@@ -168,22 +168,22 @@ Partial Public Class Class_eRechnung
                 vz = xml_replace_sonderzeichen(vz)
 
                 vfieldl = "Delivery_"
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 vfield = "Delivery_ZIP"
                 vz = dt_eRechnung.Rows(0).Item(vfield)
                 vz = xml_replace_sonderzeichen(vz)
                 vfieldl = "Delivery_"
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 ' Every address in this file gets the fixed country AT, whatever the stored data
                 ' holds.
-                vline = "<" & segText & "Country " & segText & "CountryCode=""AT"">Österreich</" & segText & "Country>"
+                vline = "<" & vprefix & "Country " & vprefix & "CountryCode=""AT"">Österreich</" & vprefix & "Country>"
                 sw.WriteLine(vline)
 
-                vline = "</" & segText & "Address>"
+                vline = "</" & vprefix & "Address>"
                 sw.WriteLine(vline)
 
                 vfield = "Delivery_Contact"
@@ -192,20 +192,20 @@ Partial Public Class Class_eRechnung
                 vfieldl = "Delivery_"
 
                 If vz <> "" Then
-                    ' Contact is written with literal tag names, and segText is not applied.
+                    ' Contact is written with literal tag names, and vprefix is not applied.
                     vline = "<Contact><Name>" & vz & "</Name></Contact>"
                     sw.WriteLine(vline)
                 End If
 
             End If
 
-            vline = "</" & segText & "Delivery>"
+            vline = "</" & vprefix & "Delivery>"
             sw.WriteLine(vline)
 
 
             ' Emittent - Biller
             '================================================
-            vline = "<" & segText & "Biller>"
+            vline = "<" & vprefix & "Biller>"
             sw.WriteLine(vline)
 
             ' Biller_VATIdentificationNumber
@@ -214,12 +214,12 @@ Partial Public Class Class_eRechnung
             vfieldl = "Biller_"
 
             ' The element holds the result of eRechnung_UID, not the raw column.
-            vstr_suchergebnis = eRechnung_UID(vz, vi_biller_uid)
+            vuid = eRechnung_UID(vz, vuid_fehler)
 
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vstr_suchergebnis & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vuid & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
-            vline = "<" & segText & "Address>"
+            vline = "<" & vprefix & "Address>"
             sw.WriteLine(vline)
 
             ' Biller_Name
@@ -227,31 +227,31 @@ Partial Public Class Class_eRechnung
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Biller_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
             vfield = "Biller_Street"
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Biller_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
             vfield = "Biller_Town"
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Biller_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
 
             vfield = "Biller_ZIP"
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vfieldl = "Biller_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
-            vline = "<" & segText & "Country " & segText & "CountryCode=""AT"">Österreich</" & segText & "Country>"
+            vline = "<" & vprefix & "Country " & vprefix & "CountryCode=""AT"">Österreich</" & vprefix & "Country>"
             sw.WriteLine(vline)
 
 
@@ -259,7 +259,7 @@ Partial Public Class Class_eRechnung
             vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
             vfieldl = "Biller_"
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
@@ -269,10 +269,10 @@ Partial Public Class Class_eRechnung
             vfieldl = "Biller_"
             ' The biller Email is always written, as an empty element when the column is null or
             ' empty.
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
-            vline = "</" & segText & "Address>"
+            vline = "</" & vprefix & "Address>"
             sw.WriteLine(vline)
 
             vfield = "Biller_Contact"
@@ -288,16 +288,16 @@ Partial Public Class Class_eRechnung
             vfield = "InvoiceRecipientsBillerID"
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vfieldl = ""
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
-            vline = "</" & segText & "Biller>"
+            vline = "</" & vprefix & "Biller>"
             sw.WriteLine(vline)
 
 
             ' Empfänger( )
             '===================================================
-            vline = "<" & segText & "InvoiceRecipient>"
+            vline = "<" & vprefix & "InvoiceRecipient>"
             sw.WriteLine(vline)
 
             vfield = "Recipient_VATIdentificationNumber"
@@ -307,13 +307,13 @@ Partial Public Class Class_eRechnung
             ' An empty recipient VAT number writes the fixed value 00000000. A non-empty one whose
             ' eRechnung_UID result is empty writes no element at all.
             If vz <> "" Then
-                vstr_suchergebnis = eRechnung_UID(vz, vi_biller_uid)
-                If vstr_suchergebnis <> "" Then
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vstr_suchergebnis & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vuid = eRechnung_UID(vz, vuid_fehler)
+                If vuid <> "" Then
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vuid & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
             Else
-                vline = "<" & segText & "VATIdentificationNumber>00000000</" & segText & "VATIdentificationNumber>"
+                vline = "<" & vprefix & "VATIdentificationNumber>00000000</" & vprefix & "VATIdentificationNumber>"
                 sw.WriteLine(vline)
             End If
 
@@ -323,14 +323,14 @@ Partial Public Class Class_eRechnung
                 ' The OrderReference block opens when any of OrderID, Order_ReferenceDate or
                 ' Order_Description is non-null. A column that is non-null but empty adds no
                 ' child.
-                vline = "<" & segText & "OrderReference>"
+                vline = "<" & vprefix & "OrderReference>"
                 sw.WriteLine(vline)
 
                 vfield = "OrderID"
                 vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
                 vfieldl = ""
                 If vz <> "" Then
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
@@ -341,7 +341,7 @@ Partial Public Class Class_eRechnung
                     ' The date is tested as text through nz, then read again from the row as a
                     ' Date.
                     vdatum = dt_eRechnung.Rows(0).Item(vfield)
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
@@ -350,16 +350,16 @@ Partial Public Class Class_eRechnung
                 vz = xml_replace_sonderzeichen(vz)
                 vfieldl = "Order_"
                 If vz <> "" Then
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
-                vline = "</" & segText & "OrderReference>"
+                vline = "</" & vprefix & "OrderReference>"
                 sw.WriteLine(vline)
 
             End If
 
-            vline = "<" & segText & "Address>"
+            vline = "<" & vprefix & "Address>"
             sw.WriteLine(vline)
 
             ' Recipient_Name
@@ -368,14 +368,14 @@ Partial Public Class Class_eRechnung
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Recipient_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
             vfield = "Recipient_Street"
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Recipient_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
             ' Recipient_city
@@ -383,16 +383,16 @@ Partial Public Class Class_eRechnung
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Recipient_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
             vfield = "Recipient_ZIP"
             vz = dt_eRechnung.Rows(0).Item(vfield)
             vfieldl = "Recipient_"
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
-            vline = "<" & segText & "Country " & segText & "CountryCode=""AT"">Österreich</" & segText & "Country>"
+            vline = "<" & vprefix & "Country " & vprefix & "CountryCode=""AT"">Österreich</" & vprefix & "Country>"
             sw.WriteLine(vline)
 
             vfield = "Recipient_Email"
@@ -400,11 +400,11 @@ Partial Public Class Class_eRechnung
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "Recipient_"
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
-            vline = "</" & segText & "Address>"
+            vline = "</" & vprefix & "Address>"
             sw.WriteLine(vline)
 
             vfield = "Recipient_Contact"
@@ -421,17 +421,17 @@ Partial Public Class Class_eRechnung
             vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
             If vz <> "" Then
                 vfieldl = ""
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
-            vline = "</" & segText & "InvoiceRecipient>"
+            vline = "</" & vprefix & "InvoiceRecipient>"
             sw.WriteLine(vline)
 
 
             ' Invoice Details
             '================================================
-            vline = "<" & segText & "Details>"
+            vline = "<" & vprefix & "Details>"
             sw.WriteLine(vline)
 
             Dim vb_letzte_description As Boolean
@@ -443,13 +443,13 @@ Partial Public Class Class_eRechnung
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = ""
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
             ' This ItemList holds the first group of detail rows; the loop may close it and open
             ' further ones.
-            vline = "<" & segText & "ItemList>"
+            vline = "<" & vprefix & "ItemList>"
             sw.WriteLine(vline)
 
             vi_maxi = dt_eRechnung_detail.Rows.Count
@@ -469,20 +469,20 @@ Partial Public Class Class_eRechnung
                     ' list holds rows 0 to 2 and another holds rows 3 and 4, and each starts with
                     ' its header.
                     If vi > 0 Then
-                        vline = "</" & segText & "ItemList>"
+                        vline = "</" & vprefix & "ItemList>"
                         sw.WriteLine(vline)
 
-                        vline = "<" & segText & "ItemList>"
+                        vline = "<" & vprefix & "ItemList>"
                         sw.WriteLine(vline)
                     End If
 
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
                 ' Invoice_ Detail
                 '=================================================
-                vline = "<" & segText & "ListLineItem>"
+                vline = "<" & vprefix & "ListLineItem>"
                 sw.WriteLine(vline)
 
                 vfield = "Description"
@@ -490,7 +490,7 @@ Partial Public Class Class_eRechnung
                 vz = xml_replace_sonderzeichen(vz)
                 vfieldl = ""
                 If vz <> "" Then
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
@@ -499,11 +499,11 @@ Partial Public Class Class_eRechnung
                 vz = xml_replace_sonderzeichen(vz)
                 vfieldl = ""
                 If vz <> "" Then
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary)
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary)
                     If class_h_db.nz(dt_eRechnung_detail, vi, "ArticleNumberType", "") <> "" Then
-                        vline = vline & " " & segText & "ArticleNumberType=""" & class_h_db.nz(dt_eRechnung_detail, vi, "ArticleNumberType", "") & """" & " "
+                        vline = vline & " " & vprefix & "ArticleNumberType=""" & class_h_db.nz(dt_eRechnung_detail, vi, "ArticleNumberType", "") & """" & " "
                     End If
-                    vline = vline & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = vline & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
@@ -513,13 +513,13 @@ Partial Public Class Class_eRechnung
                 ' E.
                 vs_amount = xml_zahl_to_string(Math.Round(dt_eRechnung_detail.Rows(vi).Item(vfield), 4))
                 vfieldl = ""
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary)
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary)
                 vz = class_h_db.nz(dt_eRechnung_detail, vi, "Unit", "")
                 If vz = "" Then
                     vz = "E"
                 End If
-                vline = vline & " " & segText & "Unit=""" & vz & """"
-                vline = vline & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = vline & " " & vprefix & "Unit=""" & vz & """"
+                vline = vline & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 ' eRechnung_detail."UnitPrice (EK)
@@ -528,7 +528,7 @@ Partial Public Class Class_eRechnung
                 ' Unitprice 4 Stellen
                 vs_amount = xml_zahl_to_string(Math.Round(dt_eRechnung_detail.Rows(vi).Item(vfield), 4))
                 vfieldl = ""
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 ' VATRate
@@ -582,22 +582,22 @@ Partial Public Class Class_eRechnung
                 vfieldl = ""
                 If vz <> "" Then
 
-                    vline = "<" & segText & "InvoiceRecipientsOrderReference>"
+                    vline = "<" & vprefix & "InvoiceRecipientsOrderReference>"
                     sw.WriteLine(vline)
 
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
 
                     vfield = "OrderPositionNumber"
                     vz = class_h_db.nz(dt_eRechnung_detail, vi, vfield, "")
                     vfieldl = ""
                     If vz <> "" Then
-                        vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                        vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                         sw.WriteLine(vline)
                     End If
 
 
-                    vline = "</" & segText & "InvoiceRecipientsOrderReference>"
+                    vline = "</" & vprefix & "InvoiceRecipientsOrderReference>"
                     sw.WriteLine(vline)
 
                 End If
@@ -609,7 +609,7 @@ Partial Public Class Class_eRechnung
                     ' The block opens when one of the listed columns is non-null. Each child is
                     ' still skipped when its text is empty, so the block can be written with no
                     ' children.
-                    vline = "<" & segText & "AdditionalInformation>"
+                    vline = "<" & vprefix & "AdditionalInformation>"
                     sw.WriteLine(vline)
 
                     vfield = "AdditionalInformation_SerialNumber"
@@ -617,7 +617,7 @@ Partial Public Class Class_eRechnung
                     vz = xml_replace_sonderzeichen(vz)
                     vfieldl = ""
                     If vz <> "" Then
-                        vline = "<" & segText & "SerialNumber" & ">" & vz & "</" & segText & "SerialNumber" & ">"
+                        vline = "<" & vprefix & "SerialNumber" & ">" & vz & "</" & vprefix & "SerialNumber" & ">"
                         sw.WriteLine(vline)
                     End If
 
@@ -626,7 +626,7 @@ Partial Public Class Class_eRechnung
                     vz = xml_replace_sonderzeichen(vz)
                     vfieldl = ""
                     If vz <> "" Then
-                        vline = "<" & segText & "ChargeNumber" & ">" & vz & "</" & segText & "ChargeNumber" & ">"
+                        vline = "<" & vprefix & "ChargeNumber" & ">" & vz & "</" & vprefix & "ChargeNumber" & ">"
                         sw.WriteLine(vline)
                     End If
 
@@ -635,7 +635,7 @@ Partial Public Class Class_eRechnung
                     vz = xml_replace_sonderzeichen(vz)
                     vfieldl = ""
                     If vz <> "" Then
-                        vline = "<" & segText & "Boxes" & ">" & vz & "</" & segText & "Boxes" & ">"
+                        vline = "<" & vprefix & "Boxes" & ">" & vz & "</" & vprefix & "Boxes" & ">"
                         sw.WriteLine(vline)
                     End If
 
@@ -644,16 +644,16 @@ Partial Public Class Class_eRechnung
                     vz = xml_replace_sonderzeichen(vz)
                     vfieldl = ""
                     If vz <> "" Then
-                        vline = "<" & segText & "Weight"
+                        vline = "<" & vprefix & "Weight"
                         ' Weight_Unit adds a Unit attribute when it is not null.
                         If Not IsDBNull(dt_eRechnung_detail.Rows(vi).Item("AdditionalInformation_Weight_Unit")) Then
-                            vline = vline & " " & segText & "Unit=""" & dt_eRechnung_detail.Rows(vi).Item("AdditionalInformation_Weight_Unit") & """" & " "
+                            vline = vline & " " & vprefix & "Unit=""" & dt_eRechnung_detail.Rows(vi).Item("AdditionalInformation_Weight_Unit") & """" & " "
                         End If
-                        vline = vline & ">" & vz & "</" & segText & "Weight>"
+                        vline = vline & ">" & vz & "</" & vprefix & "Weight>"
                         sw.WriteLine(vline)
                     End If
 
-                    vline = "</" & segText & "AdditionalInformation>"
+                    vline = "</" & vprefix & "AdditionalInformation>"
                     sw.WriteLine(vline)
 
                 End If
@@ -667,11 +667,11 @@ Partial Public Class Class_eRechnung
                 vfieldl = ""
                 ' LineItemAmount appears twice per line, both times rounded to two places: as
                 ' TaxableAmount in the TaxItem of the line and here as the line total.
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
 
-                vline = "</" & segText & "ListLineItem>"
+                vline = "</" & vprefix & "ListLineItem>"
                 sw.WriteLine(vline)
 
                 ' FooterDescription
@@ -687,12 +687,12 @@ Partial Public Class Class_eRechnung
                         vb_letzte_description = False
                     End If
 
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
 
                     ' RECHNUNG-item-Detail REPEAT-ende
                     If vb_letzte_description Then
-                        vline = "</" & segText & "ItemList>"
+                        vline = "</" & vprefix & "ItemList>"
                         sw.WriteLine(vline)
                     End If
                 End If
@@ -702,7 +702,7 @@ Partial Public Class Class_eRechnung
             ' Closes the last open ItemList. With no detail rows, the list opened before the loop
             ' is written empty.
             If vb_letzte_description = False Then
-                vline = "</" & segText & "ItemList>"
+                vline = "</" & vprefix & "ItemList>"
                 sw.WriteLine(vline)
             End If
 
@@ -713,11 +713,11 @@ Partial Public Class Class_eRechnung
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = ""
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
-            vline = "</" & segText & "Details>"
+            vline = "</" & vprefix & "Details>"
             sw.WriteLine(vline)
 
 
@@ -733,10 +733,10 @@ Partial Public Class Class_eRechnung
             ' totals below. Without it, vx stays 0.0.
             If vz <> "" Then
 
-                vline = "<" & segText & "ReductionAndSurchargeDetails>"
+                vline = "<" & vprefix & "ReductionAndSurchargeDetails>"
                 sw.WriteLine(vline)
 
-                vline = "<" & segText & "Reduction>"
+                vline = "<" & vprefix & "Reduction>"
                 sw.WriteLine(vline)
 
                 ' Base_Amount
@@ -745,7 +745,7 @@ Partial Public Class Class_eRechnung
                 vline_item = Math.Round(dt_eRechnung.Rows(0).Item("Reduction_" & vfield), 2)
                 vs_amount = xml_zahl_to_string(vline_item)
                 vfieldl = ""
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 ' Percentage
@@ -759,7 +759,7 @@ Partial Public Class Class_eRechnung
                 vs_amount = xml_zahl_to_string(vline_item)
                 vs_taxable_amount = vs_amount
                 vfieldl = ""
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
                 ' TaxRate
@@ -791,17 +791,17 @@ Partial Public Class Class_eRechnung
                 vline = "</TaxItem>"
                 sw.WriteLine(vline)
 
-                vline = "</" & segText & "Reduction>"
+                vline = "</" & vprefix & "Reduction>"
                 sw.WriteLine(vline)
 
-                vline = "</" & segText & "ReductionAndSurchargeDetails>"
+                vline = "</" & vprefix & "ReductionAndSurchargeDetails>"
                 sw.WriteLine(vline)
 
             End If
 
 
             ' Tax
-            vline = "<" & segText & "Tax>"
+            vline = "<" & vprefix & "Tax>"
             sw.WriteLine(vline)
 
             Dim vdt_tax As DataTable
@@ -849,7 +849,7 @@ Partial Public Class Class_eRechnung
                 vs_amount = xml_zahl_to_string(Math.Round(vline_item * (vd / 100), 2))
                 vfieldl = ""
 
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
 
@@ -858,7 +858,7 @@ Partial Public Class Class_eRechnung
 
             Next vi
 
-            vline = "</" & segText & "Tax>"
+            vline = "</" & vprefix & "Tax>"
             sw.WriteLine(vline)
 
             ' Invoice_total Info
@@ -869,19 +869,19 @@ Partial Public Class Class_eRechnung
             'Brutto = (Variable+ Fixe Kosten + Steuer)
             vs_amount = xml_zahl_to_string(Math.Round(dt_eRechnung.Rows(0).Item(vfield), 2))
             vfieldl = ""
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
             ' PayableAmount
             vfield = "PayableAmount"
             ' vfieldl is still empty from above, so the element name stays PayableAmount.
-            vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+            vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vs_amount & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
             sw.WriteLine(vline)
 
 
             ' InvoiceRecipient Payment Method ( Zahlungsinformationen
             '================================================
-            vline = "<" & segText & "PaymentMethod>"
+            vline = "<" & vprefix & "PaymentMethod>"
             sw.WriteLine(vline)
 
             vfield = "Payment_Comment"
@@ -890,23 +890,23 @@ Partial Public Class Class_eRechnung
             ' Payment_Comment is written as Comment.
             vfieldl = "Payment_"
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
             ' UniversalBankTransaction and BeneficiaryAccount are always written. BIC, IBAN and
             ' owner are each left out when empty.
-            vline = "<" & segText & "UniversalBankTransaction>"
+            vline = "<" & vprefix & "UniversalBankTransaction>"
             sw.WriteLine(vline)
 
-            vline = "  <" & segText & "BeneficiaryAccount>"
+            vline = "  <" & vprefix & "BeneficiaryAccount>"
             sw.WriteLine(vline)
 
             vfield = "BIC"
             vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
             vfieldl = ""
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
@@ -914,7 +914,7 @@ Partial Public Class Class_eRechnung
             vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
             vfieldl = ""
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
@@ -923,11 +923,11 @@ Partial Public Class Class_eRechnung
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = ""
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
-            vline = "</" & segText & "BeneficiaryAccount>"
+            vline = "</" & vprefix & "BeneficiaryAccount>"
             sw.WriteLine(vline)
 
             vfield = "PaymentReference"
@@ -935,19 +935,19 @@ Partial Public Class Class_eRechnung
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = ""
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
-            vline = "</" & segText & "UniversalBankTransaction>"
+            vline = "</" & vprefix & "UniversalBankTransaction>"
             sw.WriteLine(vline)
 
-            vline = "</" & segText & "PaymentMethod>"
+            vline = "</" & vprefix & "PaymentMethod>"
             sw.WriteLine(vline)
 
 
             ' PaymentConditions is always written; DueDate appears only when it is set.
-            vline = "<" & segText & "PaymentConditions>"
+            vline = "<" & vprefix & "PaymentConditions>"
             sw.WriteLine(vline)
 
             ' PaymentConditions_DueDate
@@ -955,7 +955,7 @@ Partial Public Class Class_eRechnung
             vfieldl = "PaymentConditions_"
             If Not IsDBNull(dt_eRechnung.Rows(0).Item(vfield)) Then
                 vdatum = dt_eRechnung.Rows(0).Item(vfield)
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
@@ -967,14 +967,14 @@ Partial Public Class Class_eRechnung
             ' as nz returns it, without rounding.
             If vz <> "" Then
 
-                vline = "<" & segText & "Discount>"
+                vline = "<" & vprefix & "Discount>"
                 sw.WriteLine(vline)
 
                 vfield = "Discount_PaymentDate"
                 vfieldl = "Discount_"
                 If Not IsDBNull(dt_eRechnung.Rows(0).Item(vfield)) Then
                     vdatum = dt_eRechnung.Rows(0).Item(vfield)
-                    vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                    vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & Year(vdatum) & "-" & Format(vdatum, "MM") & "-" & Format(vdatum, "dd") & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                     sw.WriteLine(vline)
                 End If
 
@@ -982,10 +982,10 @@ Partial Public Class Class_eRechnung
                 vfield = "Discount_Percentage"
                 vz = class_h_db.nz(dt_eRechnung, 0, vfield, "")
                 vfieldl = "Discount_"
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
 
-                vline = "</" & segText & "Discount>"
+                vline = "</" & vprefix & "Discount>"
                 sw.WriteLine(vline)
 
             End If
@@ -995,11 +995,11 @@ Partial Public Class Class_eRechnung
             vz = xml_replace_sonderzeichen(vz)
             vfieldl = "PaymentConditions_"
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
-            vline = "</" & segText & "PaymentConditions>"
+            vline = "</" & vprefix & "PaymentConditions>"
             sw.WriteLine(vline)
 
 
@@ -1009,13 +1009,13 @@ Partial Public Class Class_eRechnung
             ' Invoice_Comment becomes Comment, the last child of Invoice.
             vfieldl = "Invoice_"
             If vz <> "" Then
-                vline = "<" & segText & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & segText & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
+                vline = "<" & vprefix & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">" & vz & "</" & vprefix & "" & Replace(vfield, vfieldl, "", 1, -1, CompareMethod.Binary) & ">"
                 sw.WriteLine(vline)
             End If
 
 
             ' Invoice_END
-            vline = "</" & segText & "Invoice>"
+            vline = "</" & vprefix & "Invoice>"
             sw.WriteLine(vline)
 
             ' The writer must be closed before the parse below. The stream was opened with

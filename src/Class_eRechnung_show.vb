@@ -160,11 +160,11 @@ End select
         Dim xfehler As String
         Dim xnr As Long
         Dim vi As Long
-        Dim xstr As String
+        Dim xcaption As String
         Dim xmsg As MsgBoxResult
         Dim xdt_feld As String
 
-        xstr = "eRechnung speichern"
+        xcaption = "eRechnung speichern"
 
         ' The visible save button is the only marker of unsaved edits. When it is hidden there is
         ' nothing to save, and True lets callers such as eRechnung_new_open carry on.
@@ -173,7 +173,7 @@ End select
             Return True
         End If
         If vreadonly = True Then
-            MsgBox("Readonly-Modus", MsgBoxStyle.Critical, xstr)
+            MsgBox("Readonly-Modus", MsgBoxStyle.Critical, xcaption)
             Return True
         End If
 
@@ -199,7 +199,7 @@ End select
                 Exit Function
             End If
 
-            xmsg = MsgBox("Sollen die Änderungen gespeichert werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, xstr)
+            xmsg = MsgBox("Sollen die Änderungen gespeichert werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, xcaption)
             ' Answering No reloads the record from the database, which discards the edits in the
             ' controls. It still returns True, so the caller continues as if the save had
             ' succeeded.
@@ -382,8 +382,8 @@ End select
             f_neu.copy_chb.Checked = False
         Else
             f_neu.copy_chb.Checked = True
-            f_neu.copy_detail_cbo.Enabled = True
-            f_neu.copy_detail_cbo.Checked = True
+            f_neu.copy_detail_chb.Enabled = True
+            f_neu.copy_detail_chb.Checked = True
         End If
 
   ' The invoice date is always today, even for a copy. The copy takes over only the number, the
@@ -395,10 +395,10 @@ End select
             f_neu.ID_copy.Text = "0"
             f_neu.copy_chb.Checked = False
             f_neu.copy_chb.Enabled = False
-            f_neu.copy_detail_cbo.Enabled = False
+            f_neu.copy_detail_chb.Enabled = False
         Else
             f_neu.ID_copy.Text = f.ID.Text
-            f_neu.copy_detail_cbo.Enabled = True
+            f_neu.copy_detail_chb.Enabled = True
             f_neu.copy_chb.Text = "Kopie der aktuellen " & f.ü_re.Text
         End If
         f_neu.Text = "Neue Rechnung"

@@ -135,10 +135,10 @@ Public Class Class_h_internet
             Exit Function
         End If
 
-        Dim allgemein As New Class_Allgemein
+        Dim cls_all As New Class_Allgemein
 
         ' ein "@"
-        If allgemein.instr_count(xemail, "@") <> 1 Then
+        If cls_all.instr_count(xemail, "@") <> 1 Then
             Exit Function
         End If
         ' nicht mit < > arbeiten
@@ -157,7 +157,7 @@ Public Class Class_h_internet
 
         ' mind, 1  punkt nach dem @
         Dim domain As String = Mid(xemail, xpos + 1)
-        If allgemein.instr_count(domain, ".") = 0 Then
+        If cls_all.instr_count(domain, ".") = 0 Then
             Exit Function
         End If
         ' The first dot after "@" splits the domain, e.g. "mail.example.de" gives the name "mail"

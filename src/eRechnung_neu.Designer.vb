@@ -40,7 +40,7 @@ Partial Class eRechnung_neu
         Me.Speichern_btn = New System.Windows.Forms.Button()
         Me.Abrechen_btn = New System.Windows.Forms.Button()
         Me.copy_chb = New System.Windows.Forms.CheckBox()
-        Me.copy_detail_cbo = New System.Windows.Forms.CheckBox()
+        Me.copy_detail_chb = New System.Windows.Forms.CheckBox()
         Me.ID_copy = New System.Windows.Forms.TextBox()
         Me.Status = New System.Windows.Forms.Label()
         Me.GroupBox1.SuspendLayout()
@@ -241,17 +241,17 @@ Partial Class eRechnung_neu
         Me.copy_chb.Text = "Kopie der aktuellen Rechnung"
         Me.copy_chb.UseVisualStyleBackColor = True
         '
-        'copy_detail_cbo
+        'copy_detail_chb
         '
-        Me.copy_detail_cbo.AutoSize = True
-        Me.copy_detail_cbo.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.copy_detail_cbo.Enabled = False
-        Me.copy_detail_cbo.Location = New System.Drawing.Point(15, 284)
-        Me.copy_detail_cbo.Name = "copy_detail_cbo"
-        Me.copy_detail_cbo.Size = New System.Drawing.Size(160, 17)
-        Me.copy_detail_cbo.TabIndex = 11
-        Me.copy_detail_cbo.Text = "Positionen übernehmen"
-        Me.copy_detail_cbo.UseVisualStyleBackColor = True
+        Me.copy_detail_chb.AutoSize = True
+        Me.copy_detail_chb.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.copy_detail_chb.Enabled = False
+        Me.copy_detail_chb.Location = New System.Drawing.Point(15, 284)
+        Me.copy_detail_chb.Name = "copy_detail_chb"
+        Me.copy_detail_chb.Size = New System.Drawing.Size(160, 17)
+        Me.copy_detail_chb.TabIndex = 11
+        Me.copy_detail_chb.Text = "Positionen übernehmen"
+        Me.copy_detail_chb.UseVisualStyleBackColor = True
         '
         'ID_copy
         '
@@ -277,7 +277,7 @@ Partial Class eRechnung_neu
         Me.ClientSize = New System.Drawing.Size(618, 410)
         Me.Controls.Add(Me.Status)
         Me.Controls.Add(Me.ID_copy)
-        Me.Controls.Add(Me.copy_detail_cbo)
+        Me.Controls.Add(Me.copy_detail_chb)
         Me.Controls.Add(Me.copy_chb)
         Me.Controls.Add(Me.Abrechen_btn)
         Me.Controls.Add(Me.Speichern_btn)
@@ -315,7 +315,7 @@ Partial Class eRechnung_neu
     Friend WithEvents Speichern_btn As Button
     Friend WithEvents Abrechen_btn As Button
     Friend WithEvents copy_chb As CheckBox
-    Friend WithEvents copy_detail_cbo As CheckBox
+    Friend WithEvents copy_detail_chb As CheckBox
     Friend WithEvents ID_copy As TextBox
     Friend WithEvents Status As Label
     Friend WithEvents InvoiceDate As DateTimePicker

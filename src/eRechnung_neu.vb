@@ -6,11 +6,11 @@ Public Class eRechnung_neu
     ''' </summary>
     Private Sub copy_chb_CheckedChanged(sender As Object, e As EventArgs) Handles copy_chb.CheckedChanged
         If copy_chb.Checked Then
-            copy_detail_cbo.Enabled = True
+            copy_detail_chb.Enabled = True
             Dim xRechnung As New Class_eRechnung
             xRechnung.eRechnung_new_copy()
         Else
-            copy_detail_cbo.Enabled = False
+            copy_detail_chb.Enabled = False
         End If
     End Sub
 
@@ -318,7 +318,7 @@ Public Class eRechnung_neu
                 Exit Sub
             End If
             If copy_chb.Checked Then
-                If copy_detail_cbo.Checked Then
+                If copy_detail_chb.Checked Then
                     ' Positions are only copied when both boxes are checked. A source invoice with
                     ' no positions copies nothing.
                     dt = class_h_db.db_to_dt("select * from eRechnung_detail where id_eRechnung = " & copy_eRechnung_id, True, "")

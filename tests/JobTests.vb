@@ -77,7 +77,7 @@ Public Class JobTests
                         Assert.IsTrue(f_neu.copy_chb.Checked)
                         Assert.AreEqual("K-1", f_neu.InvoiceNumber.Text)
                         f_neu.InvoiceNumber.Text = "K-2"
-                        f_neu.copy_detail_cbo.Checked = True
+                        f_neu.copy_detail_chb.Checked = True
                         click(f_neu.Speichern_btn)
                     End Sub)
         Dim xcopy As DataRow = invoice("K-2")
