@@ -181,17 +181,14 @@ weiter:
             If Len(Trim(xctrl.Text)) <> 0 Then
                 ' On failure xerror_b is used as the message text.
                 If Not cl_al.bank_iban(xctrl.Text, xerror_b) Then
-                    Dim xerror As String
-                    xerror = xerror_b
-
                     write_log(True,
                                vlog_file,
                                vlog_table,
                                True,
                                "einstellungen_save()",
                                xname,
-                               xerror)
-                    status_fehler_show(xerror, True)
+                               xerror_b)
+                    status_fehler_show(xerror_b, True)
                     xctrl.Focus()
                     xctrl.BackColor = vfokus_backcolor
 
@@ -203,17 +200,14 @@ weiter:
             xctrl = find_control("e_" & xname)
             If Len(Trim(xctrl.Text)) <> 0 Then
                 If Not cl_al.bank_bic(xctrl.Text, xerror_b) Then
-                    Dim xerror As String
-                    xerror = xerror_b
-
                     write_log(True,
                                vlog_file,
                                vlog_table,
                                True,
                                "einstellungen_save()",
                                xname,
-                               xerror)
-                    status_fehler_show(xerror, True)
+                               xerror_b)
+                    status_fehler_show(xerror_b, True)
                     xctrl.Focus()
                     xctrl.BackColor = vfokus_backcolor
 

@@ -194,9 +194,6 @@ Partial Public Class Class_eRechnung
             xinvoiceXML = Convert.ToBase64String(inByte)
          End If
 
-         ' base64-String zurück in Byte[], um UTF-8-Kodierung zu prüfen
-         Dim outByte() As Byte = Convert.FromBase64String(xinvoiceXML)
-         Dim outString As String = System.Text.Encoding.Default.GetString(outByte)
          xSoapInvoice = xSoapInvoice & xinvoiceXML
          xSoapInvoice = xSoapInvoice & "</Invoice>"
 
@@ -265,7 +262,6 @@ Partial Public Class Class_eRechnung
          xhttp_request = CType(WebRequest.Create(xhttp_url), HttpWebRequest)
 
          Dim xhttp_proxy As System.Net.IWebProxy = xhttp_request.Proxy
-         Dim xhttp_new_proxy As New System.Net.WebProxy
 
          Dim xhttp_byte As Byte()
          Dim ASCIIEncoding As ASCIIEncoding = New ASCIIEncoding()

@@ -158,7 +158,6 @@ End select
     Public Function eRechnung_speichern() As Boolean
         eRechnung_speichern = False
         Dim xfehler As String
-        Dim xnr As Long
         Dim vi As Long
         Dim xcaption As String
         Dim xmsg As MsgBoxResult
@@ -216,7 +215,6 @@ End select
             status_show("Speichern ...", False)
             status_fehler_show("", False)
 
-            xnr = vi
             If check_eRechnung(vi, "eRechnung_speichern") = False Then
                 Exit Function
             End If
@@ -316,7 +314,7 @@ End select
             ' again. If that ID is not in the list, the selection is left as it is.
             combo_id_rechnung_fill(False)
             Try
-                f.ID_eRechnung_cbo.SelectedValue = xnr
+                f.ID_eRechnung_cbo.SelectedValue = vi
             Catch ex As Exception
             End Try
 
