@@ -26,7 +26,7 @@ Partial Public Class start
     ''' <summary>
     ''' Disables itself first so the automatic start runs only once.
     ''' </summary>
-    Private Sub Timer_update_Tick(sender As Object, e As EventArgs) Handles Timer_autostart.Tick
+    Private Sub Timer_autostart_Tick(sender As Object, e As EventArgs) Handles Timer_autostart.Tick
         Timer_autostart.Enabled = False
         Dim class_erechnung As New Class_eRechnung
         Application.DoEvents()
